@@ -1,0 +1,100 @@
+Imports System.Drawing.Drawing2D
+
+Public Class GForm5
+    Private alignment As ContentAlignment = ContentAlignment.TopLeft
+
+    Public Sub New(ByVal image As Image)
+        Me.InitializeComponent()
+        ' init with original size
+        Me.NumericUpDownHeight.Value = image.Height
+        Me.NumericUpDownWidth.Value = image.Width
+        ' The designer checks the percentage option, so this handler never fired; calling it
+        ' disables width, height and the lock to match.
+        Me.RadioButtonAbsolute_CheckedChanged(Nothing, Nothing)
+        Me.ComboBoxResampling.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' Turning the lock on copies width into height, so locked sides are equal, not kept at the
+    ''' image's ratio.
+    ''' </summary>
+    Private Sub NumericUpDownSizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBoxAspect.CheckedChanged
+        If Me.CheckBoxAspect.Checked Then
+            Me.NumericUpDownHeight.Value = Me.NumericUpDownWidth.Value
+        End If
+    End Sub
+
+    Private Sub NumericUpDownWidth_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NumericUpDownWidth.ValueChanged
+        If Me.CheckBoxAspect.Checked Then
+            ' The echo from the height handler stops because ValueChanged fires only when the
+            ' value changes.
+            Me.NumericUpDownHeight.Value = Me.NumericUpDownWidth.Value
+        End If
+    End Sub
+
+    Private Sub NumericUpDownHeight_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NumericUpDownHeight.ValueChanged
+        If Me.CheckBoxAspect.Checked Then
+            Me.NumericUpDownWidth.Value = Me.NumericUpDownHeight.Value
+        End If
+    End Sub
+
+    Private Sub RadioButtonPercentage_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RadioButtonPercentage.CheckedChanged
+        Me.NumericUpDownPercentage.Enabled = Me.RadioButtonPercentage.Checked
+    End Sub
+
+    Private Sub RadioButtonAbsolute_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RadioButtonAbsolute.CheckedChanged
+        Me.NumericUpDownWidth.Enabled = Me.RadioButtonAbsolute.Checked
+        Me.NumericUpDownHeight.Enabled = Me.RadioButtonAbsolute.Checked
+        Me.CheckBoxAspect.Enabled = Me.RadioButtonAbsolute.Checked
+    End Sub
+
+    Public Function ResizeImage(ByVal image_0 As Image) As Image
+        ' Calculate the new image size
+        Dim size As New Size(image_0.Width, image_0.Height)
+        Dim max As Integer = 5000
+        Dim resultBitmap As Bitmap
+        Dim resultRect As Rectangle
+        Dim resultGraphic As Graphics
+
+        '计算大小
+        If Me.RadioButtonPercentage.Checked Then
+            ' percentage
+            size.Width = Convert.ToInt32(CDec(size.Width) * Me.NumericUpDownPercentage.Value / CDec(100))
+            size.Height = Convert.ToInt32(CDec(size.Height) * Me.NumericUpDownPercentage.Value / CDec(100))
+        Else
+            ' absolute
+            size.Width = Convert.ToInt32(Me.NumericUpDownWidth.Value)
+            size.Height = Convert.ToInt32(Me.NumericUpDownHeight.Value)
+        End If
+
+        ' A 0% setting yields 0, and a Bitmap needs at least 1 pixel per side.
+        size.Width = Math.Max(1, size.Width)
+        size.Height = Math.Max(1, size.Height)
+
+        'size图片
+        size.Height = Math.Min(size.Height, max)
+        size.Width = Math.Min(size.Width, max)
+        resultRect = New Rectangle(0, 0, size.Width, size.Height)
+        resultBitmap = New Bitmap(resultRect.Width, resultRect.Height)
+
+        resultGraphic = Graphics.FromImage(resultBitmap)
+        ' Indexes 0 and 1 both give bicubic; any other index keeps the Graphics default.
+        Select Case Me.ComboBoxResampling.SelectedIndex
+            Case 0, 1
+                resultGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
+                Exit Select
+            Case 2
+                resultGraphic.InterpolationMode = InterpolationMode.HighQualityBilinear
+                Exit Select
+            Case 3
+                resultGraphic.InterpolationMode = InterpolationMode.NearestNeighbor
+                Exit Select
+        End Select
+
+        resultGraphic.DrawImage(image_0, 0, 0, resultBitmap.Width, resultBitmap.Height)
+        resultGraphic.Dispose()
+        ' The caller owns the new bitmap and must dispose it.
+        Return resultBitmap
+    End Function
+
+End Class

@@ -1,0 +1,464 @@
+#Region " Imports "
+Imports System.Drawing
+Imports System.Security.Permissions
+Imports System.Windows.Forms
+Imports System.Runtime.InteropServices
+
+#End Region
+
+#Region " RegionSelectForm Class "
+<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public NotInheritable Class RegionSelectForm
+    Inherits System.Windows.Forms.Form
+
+#Region " BringWindowToTop API "
+    'This API is being used to get the requested window as the top most window within the
+    'GUI thread that owns it.In other words, the window is brought to the foreground, while
+    'other windows are temporarily dropped to a lower point than it. It is easy to use
+    'this API to bring a supposedly running window to the foreground, instead of
+    'enumerating through the subwindows and end up going a mess by bringing an already
+    'foreground minimized window to the top of the screen. It has some restrictions
+    'too, which it goes by, but mostly we use it on our own windows, specifically
+    'on forms as here.
+    <DllImport("user32", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> _
+    Public Shared Function BringWindowToTop(ByVal hWnd As IntPtr) As IntPtr
+    End Function
+#End Region
+
+
+    Private resources As System.ComponentModel.IContainer   ' Required by the Windows Form Designer.
+    Private screenPict As Image      'Stores the screen capture
+    Private windowSorter As WindowEnumerator
+    Private rectList As List(Of WindowEnumerator.WindowEntry)
+    ''' <summary>
+    ''' Mouse down sets only Location. Width and height are filled in on mouse up and can be
+    ''' negative until GetNormRect runs.
+    ''' </summary>
+    Private ptMouse As Rectangle            'Stores the rectangle selected with the mouse
+    Private handleRect As WindowEnumerator.WindowEntry 'Stores the window under the mouse
+    ''' <summary>
+    ''' When True, OnPaint draws only the screenshot with no dimming, frames or tooltip.
+    ''' </summary>
+    Private screenRect As Boolean             'Determines if the selection part should be skipped when painting
+    Private myPen As Pen      'Pen for the selected rectangles
+    Private GreenBrush2 As Pen   'Pen for the window under the mouse
+    Private myBrush As Brush     'Brush for the area outside the selection
+    Private anchor As AnchorStyles  'Stores the current dock location which has the least interference
+    Private captureBox As Rectangle 'Contains the rectangle of the tooltip at the
+    'current dock location.
+    Private toolTipText As String     'toolTipText to be drawn on the tooltip
+    Private toolTipTitle As String    'title to be drawn on the tooltip
+
+    Private magRect As Rectangle  'Stores loc and dim of magnifier window
+    ''' <summary>
+    ''' Puts the magnifier caption at the top when True and at the bottom when False.
+    ''' </summary>
+    Private fAPressed As Boolean
+    Private ptTop As Point        'Stores the point shown in the magnifier
+
+    ''' <param name="capturedImage">Image that has to be captured</param>
+    ''' <remarks></remarks>
+    Public Sub New(ByVal capturedImage As Image, ByVal winSorter As WindowEnumerator)
+        ' The other constructor has to create myPen and GreenBrush2, because their widths are set
+        ' right below.
+        Me.New(capturedImage)
+
+        ' A non-null sorter switches the form to window selection mode. Nothing means rectangle
+        ' selection mode.
+        Me.windowSorter = winSorter
+
+        Cursor = Cursors.Default
+        Me.myPen.Width = 4
+        Me.GreenBrush2.Width = 4
+
+        'Loads the string in the memory from the resources
+        toolTipText = ResourceStrings.GetStringResource04()
+
+        ' Loads the string in the memory from the resources
+        toolTipTitle = ResourceStrings.GetStringResource05()
+
+        'Setup all the settings for the toolTipText.
+        InitializeToolTips()
+
+    End Sub
+
+#Region " Paint Handler - Draws Toolstrip and ToolTip "
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        Dim rc As Rectangle, gr As Graphics = e.Graphics
+
+        ' Paint the picture
+        rc = New Rectangle(0, 0, screenPict.Width, screenPict.Height)
+
+        ' Drawn unscaled so that screenshot pixels line up one to one with client coordinates,
+        ' which the selection math depends on.
+        gr.DrawImageUnscaledAndClipped(screenPict, rc)
+
+        'If the flag is set, then don't paint the selection part
+        If Me.screenRect Then Exit Sub
+
+        ' Calculate and fill the darker area outside the selection
+        If Me.windowSorter Is Nothing Then
+            'We are in the rectangle selection mode
+            If (Me.ptMouse.Width <> 0) AndAlso (Me.ptMouse.Height <> 0) Then
+
+                ' The whole screen minus the selection. Only this part gets the dimming brush.
+                Dim boundRect As Region = _
+                 New Region(rc)
+                ' Normalized because ptMouse can hold a negative width or height.
+                boundRect.Exclude(GetNormRect(Me.ptMouse))
+                gr.FillRegion(Me.myBrush, boundRect)
+                boundRect.Dispose()
+
+                'Draw only the bounding rectangle
+                gr.DrawRectangle(Me.myPen, GetNormRect(Me.ptMouse))
+            End If
+
+            'Draw the magnifier when it has a size
+            If (Me.magRect.Width <> 0 Or Me.magRect.Height <> 0) Then
+                ' The magnifier is split into a 15-pixel caption strip and the zoomed image area.
+                Dim frame As Rectangle
+                Dim titleRect As Rectangle
+
+                If Me.fAPressed Then
+                    'The caption is at the top of the magnifier
+                    frame = _
+                     New Rectangle(Me.magRect.X, _
+                                   Me.magRect.Y + 15, _
+                                   Me.magRect.Width, _
+                                   Me.magRect.Height - 15)
+
+                    'Get the title bar into the rectangle
+                    titleRect = New Rectangle(Me.magRect.X, _
+                                Me.magRect.Y, _
+                                Me.magRect.Width, _
+                                15)
+                Else
+                    'The caption is at the bottom of the magnifier
+                    frame = _
+                     New Rectangle(Me.magRect.X, _
+                                   Me.magRect.Y, _
+                                   Me.magRect.Width, _
+                                   Me.magRect.Height - 15)
+
+                    'Get the title bar into the rectangle
+                    titleRect = New Rectangle(Me.magRect.X, _
+                                Me.magRect.Bottom - 15, _
+                                Me.magRect.Width, _
+                                15)
+                End If
+
+                'Shrink the rectangle
+                frame.X = frame.X + 5
+                ' Inset by 5 on the left and top and by 9 overall, which leaves a 4-pixel margin
+                ' on the right and bottom. A 150-wide area becomes 141 wide, starting 5 pixels in.
+                frame.Y = frame.Y + 5
+                frame.Width = frame.Width - 9
+                frame.Height = frame.Height - 9
+
+                'This is used for magnifiying the selected part. Contains the
+                'source rectangle for the magnifier
+                Dim rectSrc As New RectangleF(CSng(ptTop.X - ((frame.Width / 2.0) / 10)), CSng(ptTop.Y - ((frame.Height / 2.0) / 10)), CSng(frame.Width / 10.0), CSng(frame.Height / 10.0))
+
+                ' The container restores the interpolation, smoothing and offset modes after the
+                ' zoomed image is drawn, so the rest of the paint keeps its normal settings.
+                Dim gstate As System.Drawing.Drawing2D.GraphicsContainer = gr.BeginContainer
+                'Start image drawing
+                gr.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor
+                gr.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.None
+                ' NearestNeighbor keeps each source pixel as a sharp block. Half offset keeps
+                ' those blocks from shifting by half a pixel.
+                gr.PixelOffsetMode = System.Drawing.Drawing2D.PixelOffsetMode.Half
+
+                ' The source is a tenth of the frame size and centered on ptTop, which gives a 10x
+                ' zoom. A 141x126 frame shows a 14.1x12.6 pixel patch.
+                gr.DrawImage(Me.screenPict, _
+                 frame, _
+                 rectSrc, _
+                 GraphicsUnit.Pixel)
+
+                'End image drawing
+                gr.EndContainer(gstate)
+
+                'Shrink by 25% in both directions => make it 50% of original
+                titleRect.X = CInt(titleRect.X + (titleRect.Width * 0.25))
+                ' A caption 200 wide becomes 100 wide, starting 50 in.
+                titleRect.Width = CInt(titleRect.Width * 0.5)
+
+                'Draw a solid rectangle - where the message has to go
+                gr.FillRectangle(Brushes.AliceBlue, titleRect.X, titleRect.Y - 1, titleRect.Width, titleRect.Height + 2)
+                ' One pixel above and two taller than the caption, so the box overlaps the frame
+                ' edge.
+                gr.DrawRectangle(Pens.DarkBlue, titleRect.X, titleRect.Y - 1, titleRect.Width, titleRect.Height + 2)
+
+                ' Shows ptTop as text, formatted for the current culture.
+                Dim converter As New PointConverter()
+                TextRenderer.DrawText(gr, converter.ConvertToString(Me.ptTop), Me.Font, titleRect, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+
+                'finally after everything is in place draw the center lines
+                If Me.fAPressed Then
+                    ' Rebuilt because the frame was shrunk above. The crosshair is measured on the
+                    ' full image area.
+                    frame = _
+                     New Rectangle(Me.magRect.X, _
+                                   Me.magRect.Y + 15, _
+                                   Me.magRect.Width, _
+                                   Me.magRect.Height - 15)
+                Else
+                    frame = _
+                                New Rectangle(Me.magRect.X, _
+                                 Me.magRect.Y, _
+                                 Me.magRect.Width, _
+                                 Me.magRect.Height - 15)
+                End If
+
+                ' Integer division gives the center. Both lines stop 4 pixels short of the frame
+                ' edges.
+                gr.DrawLine(Pens.Black, frame.X + (frame.Width \ 2), frame.Y + 4, frame.X + (frame.Width \ 2), frame.Bottom - 4)
+                gr.DrawLine(Pens.Black, frame.X + 4, frame.Y + (frame.Height \ 2), frame.Right - 4, frame.Y + (frame.Height \ 2))
+
+                'Draw mini toolbar
+                DrawOptionsToolBar(gr, frame, False)
+            End If
+        Else
+            'We are in the window selection mode
+            Dim rgRest As New Region(rc) 'Region that is resticted to rect
+            ' Window selection mode. Selected windows and the window under the mouse stay
+            ' undimmed.
+            Dim selectBounds As Rectangle
+
+            ' Each selected window is cut out of the dimmed region. Overlapping windows are simply
+            ' excluded more than once.
+            For Each item In Me.rectList
+                'Get the screen rectangle and then convert it to Client using
+                ' RectangleToClient
+                selectBounds = Me.RectangleToClient(item.GetScreenRectangle())
+
+                'Remove everything at this location inside the client from the
+                'region -- so that it does not get drawn later
+                rgRest.Exclude(selectBounds)
+            Next
+
+            ' The window under the mouse is excluded even when it is not selected.
+            If (Me.handleRect IsNot Nothing) Then
+                'Exclude the mouse window too
+                selectBounds = Me.RectangleToClient(Me.handleRect.GetScreenRectangle())
+                rgRest.Exclude(selectBounds)
+            End If
+
+            'Now draw the rest of the screen with translucent color
+            gr.FillRegion(Me.myBrush, rgRest)
+
+            'Get rid of this region
+            rgRest.Dispose()
+
+            'Now draw the frames for the selected windows
+            For Each item In Me.rectList
+                'Get the screen area and convert from Screen to Client coordinates
+                selectBounds = Me.RectangleToClient(item.GetScreenRectangle())
+
+                'Inflate the bounding rectangle to make the lines more visible
+                selectBounds.Inflate(2, 2)
+                ' With a 4-pixel pen centered on the line, inflating by 2 puts the whole frame
+                ' outside the window, so no window content is covered.
+                gr.DrawRectangle(Me.myPen, selectBounds)
+            Next
+
+            If (Me.handleRect IsNot Nothing) Then
+                'Draw for the mouse handle
+                selectBounds = Me.RectangleToClient(Me.handleRect.GetScreenRectangle())
+                selectBounds.Inflate(2, 2)
+                ' Drawn after the selected frames, so the hover frame stays on top where they
+                ' overlap.
+                gr.DrawRectangle(Me.GreenBrush2, selectBounds)
+
+            End If
+        End If
+
+        'Draw the toolTipText border(and fill it with white)(and write some info in it)
+
+        ' Draw only when the string has some text
+        If Not String.IsNullOrEmpty(toolTipText) Then
+
+            'Since anchor has been accounted for, draw it correctly by calculating elsewhere from
+            'TopLeft co-ordinates of the screen
+            Dim rc2 As Rectangle = captureBox
+            ' Top keeps the stored location, Right moves to the top-right corner, Bottom to the
+            ' bottom-right and Left to the bottom-left.
+            Select Case (anchor)
+                Case AnchorStyles.Top
+                    Exit Select
+                Case AnchorStyles.Right
+                    rc2.Location = New Point(Me.Width - captureBox.Width, 0)
+                    Exit Select
+                Case AnchorStyles.Bottom
+                    rc2.Location = New Point(Me.Width - captureBox.Width, Me.Height - captureBox.Height)
+                    Exit Select
+                Case AnchorStyles.Left
+                    rc2.Location = New Point(0, Me.Height - captureBox.Height)
+                    Exit Select
+            End Select
+
+            'Draw Toolbar tooltip border
+            DrawOptionsToolBar(gr, rc2, True)
+
+            ' Created on every paint and disposed at the end of this block.
+            Dim fntTitle As New Font(Me.Font.Name, 12, FontStyle.Bold)
+            Dim fnt As New Font(Me.Font.Name, 12, FontStyle.Regular)
+            ' Text area inside the border, with a 20-pixel left margin, 4 on the right, 18 on top
+            ' and 2 at the bottom.
+            rc2.Width = rc2.Width - 24
+            rc2.X = rc2.X + 20
+            rc2.Y = rc2.Y + 18
+            rc2.Height = rc2.Height - 20
+
+            gr.DrawString(toolTipTitle, fntTitle, Brushes.Black, rc2)
+            ' The body starts 2 pixels below one title line, so a title that wraps runs into the
+            ' body text.
+            Dim vSpace As Integer = 2 + fntTitle.Height
+            rc2.Y = rc2.Y + vSpace
+            rc2.Height = rc2.Height - vSpace
+            gr.DrawString(toolTipText, fnt, Brushes.Black, rc2)
+            fntTitle.Dispose()
+            fnt.Dispose()
+        End If
+    End Sub
+
+#End Region
+
+#Region " Mouse Handlers - MouseDown "
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        'If we pressed the right mouse button,
+        'Then clear the list and return
+        If e.Button = MouseButtons.Right Then
+            ' Right click clears the selection in both modes.
+            Me.rectList.Clear()
+
+            Me.ptMouse = Rectangle.Empty
+            UpdateSelection(False)
+            Return
+        End If
+
+        'Check if we are in the rectangle selection mode
+        If (Me.windowSorter Is Nothing) Then
+            'Store the starting point of the rectangle
+            Me.ptMouse.Location = e.Location
+        End If
+
+        ' Reached only for buttons other than the right button.
+        MyBase.OnMouseDown(e)
+
+    End Sub
+#End Region
+
+#Region " MouseUp Handler "
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        If Not (Me.windowSorter Is Nothing) Then
+            'Search for the window under the mouse
+            Dim item As WindowEnumerator.WindowEntry = Me.windowSorter.FindBestRectInList(Me.PointToScreen(e.Location))
+
+            If item IsNot Nothing Then
+                ' Ctrl-click on a selected window removes it. A plain click on it leaves it
+                ' selected. An unselected window is always added.
+                If (Me.rectList.Contains(item)) Then
+                    If My.Computer.Keyboard.CtrlKeyDown Then
+                        Me.rectList.Remove(item)
+                    End If
+                Else
+                    Me.rectList.Add(item)
+                End If
+            End If
+
+            ' While Ctrl is held nothing is committed, so several windows can be collected. A
+            ' release without Ctrl commits, with False when the list is empty.
+            If (Not My.Computer.Keyboard.CtrlKeyDown) Then
+                If Me.rectList.Count = 0 Then
+                    UpdateSelection(False)
+                Else
+                    UpdateSelection(True)
+                End If
+
+            End If
+        Else
+            'The below code is completely valid, because GetNormRect uses Math.Min etc and so
+            'It works both when we go from left, top, bottomright or we start at the bottomRight
+            'or anywhere else
+            Me.ptMouse.Width = e.X - Me.ptMouse.X
+            ' Mouse down at (300,200) and up at (100,50) gives a size of -200 by -150, which
+            ' normalizes to (100,50,200,150).
+            Me.ptMouse.Height = e.Y - Me.ptMouse.Y
+            Me.ptMouse = GetNormRect(Me.ptMouse)
+
+            ' A click without a drag leaves zero width or height and counts as no selection.
+            If (Me.ptMouse.Width > 0) AndAlso (Me.ptMouse.Height > 0) Then
+                UpdateSelection(True)
+            Else
+                UpdateSelection(False)
+
+            End If
+        End If
+
+        MyBase.OnMouseUp(e)
+    End Sub
+
+#End Region
+
+    Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
+        MyBase.OnLostFocus(e)
+        ' Losing focus cancels the selection.
+        UpdateSelection(False)
+    End Sub
+
+    Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
+        'If escape key is pressed, then clear the selection
+        If ((e.KeyCode = Keys.Escape)) Then
+            'Clear the list of the selected windows
+            Me.rectList.Clear()
+
+            ' Escape clears both modes and does not reach the base handler. Other keys do.
+            Me.ptMouse = Rectangle.Empty
+            UpdateSelection(False)
+        Else
+            MyBase.OnKeyUp(e)
+        End If
+
+    End Sub
+
+#Region " Dispose Windows.Form code "
+    ''' <summary>
+    ''' The pens and brush are disposed after the base Dispose. The fields are then set to Nothing
+    ''' so a repeated call skips them.
+    ''' </summary>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+
+            If disposing AndAlso Not (Me.resources Is Nothing) Then
+                Me.resources.Dispose()
+            End If
+        Finally
+            ' Call the base dispose method
+            MyBase.Dispose(disposing)
+
+            'GDI+ objects created in Forms are not dropped
+            'so lets drop them
+            If (Not (Me.GreenBrush2 Is Nothing)) Then
+                Me.GreenBrush2.Dispose()
+            End If
+
+            If (Not (Me.myPen Is Nothing)) Then
+                Me.myPen.Dispose()
+            End If
+
+            If Not (myBrush Is Nothing) Then myBrush.Dispose()
+
+            'Reset everything
+            Me.myBrush = Nothing
+            Me.GreenBrush2 = Nothing
+            Me.myPen = Nothing
+        End Try
+    End Sub
+
+#End Region
+
+End Class
+
+#End Region
