@@ -83,7 +83,7 @@ Partial Public NotInheritable Class AeroGlassExtender
         ' This sets the process-wide default renderer before the version check, so it applies on
         ' every system and in design mode too.
         ToolStripManager.Renderer = New GradientToolStripRenderer()
-        If Environment.OSVersion.Version.Major >= 6 AndAlso Not DesignMode Then
+        If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version.Major >= 6 AndAlso Not DesignMode Then
             Dim colorTable As GlassColorTable
             Dim menuHeight As Integer = 0
             Dim ctrl As Control
@@ -139,7 +139,7 @@ Partial Public NotInheritable Class AeroGlassExtender
     Private Function IsGlassEnabled() As Boolean
         ' OrElse stops before the native call in design mode or on older systems, so dwmapi.dll is
         ' never called there.
-        If DesignMode OrElse Environment.OSVersion.Version.Major < 6 OrElse Not DwmIsCompositionEnabled() Then
+        If DesignMode OrElse Environment.OSVersion.Platform <> PlatformID.Win32NT OrElse Environment.OSVersion.Version.Major < 6 OrElse Not DwmIsCompositionEnabled() Then
             Return False
         End If
         Return True
@@ -151,7 +151,7 @@ Partial Public NotInheritable Class AeroGlassExtender
     ''' <param name="toolStrip">The <see cref="ToolStrip"/> to render.</param>
     Public Shared Sub ApplyRenderer(ByVal toolStrip As ToolStrip)
         ' The choice depends only on the major version, not on whether composition is on.
-        If Environment.OSVersion.Version.Major >= 6 Then
+        If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version.Major >= 6 Then
             toolStrip.Renderer = New FlatVerticalRenderer()
         Else
             toolStrip.Renderer = New ClassicToolStripRenderer()
@@ -417,6 +417,13 @@ Partial Public NotInheritable Class AeroGlassExtender
         Public Sub New()
             MyBase.New(New GlassColorTable)
         End Sub
+
+        ''' <summary>
+        ''' Returns the system colour with the given GetSysColor index as a <see cref="Color"/>.
+        ''' </summary>
+        Private Shared Function pb(ByVal index As Integer) As Color
+            Return ColorTranslator.FromWin32(GetSysColor(index))
+        End Function
 
         ''' <summary>
         ''' Raises the <see cref="ToolStripRenderer.RenderToolStripBackground"/> event.

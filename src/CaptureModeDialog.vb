@@ -18,7 +18,7 @@ Public Class CaptureModeDialog
         End Select
         CheckBoxIncludeCursor.Checked = AppIcons.IncludeCursor
         Me.BringToFront()
-        BringWindowToTop(Me.Handle)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then BringWindowToTop(Me.Handle)
     End Sub
 
     Private Sub CheckButtonFullScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckButtonFullScreen.Click

@@ -101,7 +101,7 @@ Public NotInheritable Class FontFormatToolbar
     Private Sub CheckBoxAntiAlias_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxAntiAlias.CheckedChanged
         Me.mobjCurrentEditingPanel.SetAntiAlias(Me.CheckBoxAntiAlias.Checked)
 
-        AppSettings.Default.ImageEditAntiAlias = Me.CheckBoxAntiAlias.Checked
+        My.Settings.ImageEditAntiAlias = Me.CheckBoxAntiAlias.Checked
     End Sub
 
 End Class

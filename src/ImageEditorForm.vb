@@ -40,9 +40,9 @@ Partial Public NotInheritable Class ImageEditorForm
 
         Me.Icon = AppIcons.EditImageIcon
 
-        Me.ImageEditControl1.DropShadow = AppSettings.Instance.ImageEditDropShadow
-        Me.ImageEditControl1.AntiAlias = AppSettings.Instance.ImageEditAntiAlias
-        Me.ImageEditControl1.PixelGrid = AppSettings.Instance.ImageEditPixelGrid
+        Me.ImageEditControl1.DropShadow = My.Settings.ImageEditDropShadow
+        Me.ImageEditControl1.AntiAlias = My.Settings.ImageEditAntiAlias
+        Me.ImageEditControl1.PixelGrid = My.Settings.ImageEditPixelGrid
 
         AeroGlassExtender.ApplyRenderer(Me.ToolStrip2)
 
@@ -86,7 +86,7 @@ Partial Public NotInheritable Class ImageEditorForm
 
         ' Windows Vista and later report major version 6 or above. Older systems get a 3D border,
         ' no panel margin and the system renderer for the status strip.
-        If Environment.OSVersion.Version.Major >= 6 Then
+        If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version.Major >= 6 Then
             Me.ImageEditControl1.BorderStyle = BorderStyle.None
             Me.PanelSide.Margin = New Padding(0, 0, 1, 0)
         Else
@@ -98,7 +98,7 @@ Partial Public NotInheritable Class ImageEditorForm
         ' Using Handle here forces the window handle to be created before it is passed to
         ' BringWindowToTop.
         Me.BringToFront()
-        ImageEditorForm.BringWindowToTop(Me.Handle)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then ImageEditorForm.BringWindowToTop(Me.Handle)
     End Sub
 
     ''' <summary>
@@ -247,7 +247,7 @@ Partial Public NotInheritable Class ImageEditorForm
     ''' </summary>
     Protected Overrides Sub OnClosed(ByVal e As EventArgs)
         MyBase.OnClosed(e)
-        AppSettings.Instance.Save()
+        My.Settings.Save()
 
         Me.ImageEditControl1.Dispose()
         Me.Dispose()
@@ -349,8 +349,8 @@ Partial Public NotInheritable Class ImageEditorForm
         Me.ImageEditControl1.PenSize = popup.GetSize()
         Me.ImageEditControl1.AntiAlias = popup.GetAntiAlias()
         Me.ImageEditControl1.DropShadow = popup.GetDropShadow()
-        AppSettings.Instance.ImageEditAntiAlias = popup.GetAntiAlias()
-        AppSettings.Instance.ImageEditDropShadow = popup.GetDropShadow()
+        My.Settings.ImageEditAntiAlias = popup.GetAntiAlias()
+        My.Settings.ImageEditDropShadow = popup.GetDropShadow()
         bShowing = False
 
     End Sub
@@ -399,8 +399,8 @@ Partial Public NotInheritable Class ImageEditorForm
         Me.ImageEditControl1.PenSize = popup.GetZoomValue()
         Me.ImageEditControl1.AntiAlias = popup.IsAntiAliasChecked()
         Me.ImageEditControl1.DropShadow = popup.IsDropShadowChecked()
-        AppSettings.Instance.ImageEditDropShadow = popup.IsDropShadowChecked()
-        AppSettings.Instance.ImageEditAntiAlias = popup.IsAntiAliasChecked()
+        My.Settings.ImageEditDropShadow = popup.IsDropShadowChecked()
+        My.Settings.ImageEditAntiAlias = popup.IsAntiAliasChecked()
         bShowing = False
 
     End Sub
@@ -519,8 +519,8 @@ Partial Public NotInheritable Class ImageEditorForm
         Me.ImageEditControl1.PenSize = popup.GetSize()
         Me.ImageEditControl1.AntiAlias = popup.GetAntiAlias()
         Me.ImageEditControl1.DropShadow = popup.GetDropShadow()
-        AppSettings.Instance.ImageEditAntiAlias = popup.GetAntiAlias()
-        AppSettings.Instance.ImageEditDropShadow = popup.GetDropShadow()
+        My.Settings.ImageEditAntiAlias = popup.GetAntiAlias()
+        My.Settings.ImageEditDropShadow = popup.GetDropShadow()
         bShowing = False
 
     End Sub
@@ -986,7 +986,7 @@ Partial Public NotInheritable Class ImageEditorForm
         ' The pixel grid toggle is stored in the settings at once, and the View menu check mark is
         ' refreshed from the control on opening.
         Me.ImageEditControl1.PixelGrid = Not Me.ImageEditControl1.PixelGrid
-        AppSettings.Instance.ImageEditPixelGrid = Me.ImageEditControl1.PixelGrid
+        My.Settings.ImageEditPixelGrid = Me.ImageEditControl1.PixelGrid
     End Sub
 
 #End Region

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Edits the capture hotkey and the output destination. Load fills the controls from AppSettings
+''' Edits the capture hotkey and the output destination. Load fills the controls from My.Settings
 ''' and AppIcons, and OK writes them back and saves.
 ''' </summary>
 Public Class OptionsDialog
@@ -25,10 +25,10 @@ Public Class OptionsDialog
         Next
         ComboBoxDestinationImageFormat.SelectedIndex = 5
 
-        Me.CheckBoxCaptureKeyAlt.Checked = ((AppSettings.Instance.HotKey And Keys.Alt) <> 0)
-        Me.CheckBoxCaptureKeyCtrl.Checked = ((AppSettings.Instance.HotKey And Keys.Control) <> 0)
-        Me.CheckBoxCaptureKeyShift.Checked = ((AppSettings.Instance.HotKey And Keys.Shift) <> 0)
-        Dim captureKey As Keys = AppSettings.Instance.HotKey
+        Me.CheckBoxCaptureKeyAlt.Checked = ((My.Settings.HotKey And Keys.Alt) <> 0)
+        Me.CheckBoxCaptureKeyCtrl.Checked = ((My.Settings.HotKey And Keys.Control) <> 0)
+        Me.CheckBoxCaptureKeyShift.Checked = ((My.Settings.HotKey And Keys.Shift) <> 0)
+        Dim captureKey As Keys = My.Settings.HotKey
         If ((captureKey And Keys.Alt) <> Keys.None) Then
             ' &H40000, &H20000 and &H10000 are the Keys.Alt, Keys.Control and Keys.Shift bits.
             ' Removing each bit that is set leaves only the key code. For example, Control plus F5
@@ -74,11 +74,11 @@ Public Class OptionsDialog
                 RadioButtonDestinationEditor.Checked = True
         End Select
 
-        TextBoxDestinationDirectory.Text = AppSettings.Instance.ImageOutputSaveDirectory
-        TextBoxDestinationFilename.Text = AppSettings.Instance.ImageOutputSaveFilename
+        TextBoxDestinationDirectory.Text = My.Settings.ImageOutputSaveDirectory
+        TextBoxDestinationFilename.Text = My.Settings.ImageOutputSaveFilename
 
         ' An unrecognised format keeps the index that was set earlier.
-        Select Case AppSettings.Instance.ImageOutputSaveImageFormat
+        Select Case My.Settings.ImageOutputSaveImageFormat
             Case "bmp"
                 ComboBoxDestinationImageFormat.SelectedIndex = 0
             Case "png"
@@ -125,9 +125,9 @@ Public Class OptionsDialog
                 key = key Or Keys.Control
             End If
 
-            AppSettings.Instance.HotKey = key
+            My.Settings.HotKey = key
             AppIcons.RegisterHotKeys()
-            AppSettings.Instance.Save()
+            My.Settings.Save()
         End If
 
 
@@ -145,32 +145,32 @@ Public Class OptionsDialog
             AppIcons.SetOutputMode(AppIcons.ImageOutputModeType.ImageEditor)
         End If
 
-        AppSettings.Instance.ImageOutputSaveDirectory = TextBoxDestinationDirectory.Text
-        AppSettings.Instance.ImageOutputSaveFilename = TextBoxDestinationFilename.Text
+        My.Settings.ImageOutputSaveDirectory = TextBoxDestinationDirectory.Text
+        My.Settings.ImageOutputSaveFilename = TextBoxDestinationFilename.Text
 
         ' These indexes must follow the same order as the Select in Load. If one list is
         ' reordered, the other must be too. An index of -1 matches no case and keeps the stored
         ' format.
         Select Case ComboBoxDestinationImageFormat.SelectedIndex
             Case 0
-                AppSettings.Instance.ImageOutputSaveImageFormat = "bmp"
+                My.Settings.ImageOutputSaveImageFormat = "bmp"
             Case 1
-                AppSettings.Instance.ImageOutputSaveImageFormat = "png"
+                My.Settings.ImageOutputSaveImageFormat = "png"
             Case 2
-                AppSettings.Instance.ImageOutputSaveImageFormat = "tiff"
+                My.Settings.ImageOutputSaveImageFormat = "tiff"
             Case 3
-                AppSettings.Instance.ImageOutputSaveImageFormat = "gif"
+                My.Settings.ImageOutputSaveImageFormat = "gif"
             Case 4
-                AppSettings.Instance.ImageOutputSaveImageFormat = "jpg"
+                My.Settings.ImageOutputSaveImageFormat = "jpg"
             Case 5
-                AppSettings.Instance.ImageOutputSaveImageFormat = "wmf"
+                My.Settings.ImageOutputSaveImageFormat = "wmf"
             Case 6
-                AppSettings.Instance.ImageOutputSaveImageFormat = "emf"
+                My.Settings.ImageOutputSaveImageFormat = "emf"
             Case 7
-                AppSettings.Instance.ImageOutputSaveImageFormat = "ico"
+                My.Settings.ImageOutputSaveImageFormat = "ico"
         End Select
 
-        AppSettings.Instance.Save()
+        My.Settings.Save()
 
     End Sub
 

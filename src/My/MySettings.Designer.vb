@@ -172,7 +172,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("PNG")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("png")>  _
         Public Property ImageOutputSaveImageFormat() As String
             Get
                 Return CType(Me("ImageOutputSaveImageFormat"),String)
