@@ -21,6 +21,11 @@ Public Module AppIcons
         ImageEditor
     End Enum
 
+    ''' <summary>
+    ''' The program's folder under the common application data; it holds Licence.lic.
+    ''' </summary>
+    Public ReadOnly g_AppSettingsDirectory As String = "TelsaRenPrintScreen"
+
     Public ReadOnly MainIcon As Icon = LoadIcon()
     Public ReadOnly EditImageIcon As Icon = LoadIcon()
 
@@ -74,6 +79,12 @@ Public Module AppIcons
     Public Sub Main()
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+
+        ' A key saved by LicenceDialog counts from the next start.
+        Dim licenceFile As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\" + g_AppSettingsDirectory + "\Licence.lic"
+        If IO.File.Exists(licenceFile) Then
+            LicenseValidator.SetLicenseKey(IO.File.ReadAllText(licenceFile))
+        End If
 
         RegisterHotKeys()
 

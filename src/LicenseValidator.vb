@@ -12,6 +12,21 @@ Partial Public NotInheritable Class LicenseValidator
             Dim tmrCheck As New System.Threading.Timer(AddressOf Me.RegistrationCheck, Nothing, &H1D4C0, -1)
         End Sub
 
+        ''' <summary>
+        ''' The timer's callback. A licence that is bound to no user or computer counts only until
+        ''' the timer runs out; from then on it must be registered.
+        ''' </summary>
+        Private Sub RegistrationCheck(ByVal state As Object)
+            Me.mbInRegistration = True
+        End Sub
+
+        ''' <summary>
+        ''' True once the unbound licence is due for registration, which makes it invalid.
+        ''' </summary>
+        Public Function RegistrationCheck() As Boolean
+            Return Me.mbInRegistration
+        End Function
+
     End Class
 
     Friend Shared Property LicenseKey() As String
@@ -27,6 +42,13 @@ Partial Public NotInheritable Class LicenseValidator
 
     Private Shared mstRSed As String = String.Empty
     Private Shared mstrP1 As String = "oE"
+
+    ''' <summary>
+    ''' Hands a licence key to the validator; IsCurrentLicenseValid checks it from then on.
+    ''' </summary>
+    Friend Shared Sub SetLicenseKey(ByVal value As String)
+        LicenseKey = value
+    End Sub
 
     Friend Shared Function IsCurrentLicenseValid() As Boolean
         Return IsLicenseKeyValid(mstRSed)
