@@ -2,14 +2,14 @@ Public NotInheritable Class FontFormatToolbar
     Inherits System.Windows.Forms.UserControl
 
     'Class private data
-    Private mobjCurrentEditingPanel As ImageEditControl
+    Private mobjCurrentEditingPanel As ImageEditor
 
 
     Private mbBusy As Boolean = False
 
 
     'Constructor
-    Public Sub New(ByVal ObjCurrentPanel As ImageEditControl)
+    Public Sub New(ByVal ObjCurrentPanel As ImageEditor)
         MyBase.New()
         mbBusy = True
         'This call is required by the Windows Form Designer.
@@ -31,7 +31,7 @@ Public NotInheritable Class FontFormatToolbar
         ToolStripButtonItalics.Checked = (CurrentFont.Style And FontStyle.Italic) <> 0
         ToolStripButtonUnderline.Checked = (CurrentFont.Style And FontStyle.Underline) <> 0
 
-        CheckBoxAntiAlias.Checked = mobjCurrentEditingPanel.ReturnAntiAlias
+        CheckBoxAntiAlias.Checked = mobjCurrentEditingPanel.Antialias
 
         'Ok after setting those values turn off the busy flag
         mbBusy = False
@@ -99,7 +99,7 @@ Public NotInheritable Class FontFormatToolbar
     End Sub
 
     Private Sub CheckBoxAntiAlias_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxAntiAlias.CheckedChanged
-        Me.mobjCurrentEditingPanel.SetAntiAlias(Me.CheckBoxAntiAlias.Checked)
+        Me.mobjCurrentEditingPanel.Antialias = Me.CheckBoxAntiAlias.Checked
 
         My.Settings.ImageEditAntiAlias = Me.CheckBoxAntiAlias.Checked
     End Sub

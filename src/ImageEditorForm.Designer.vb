@@ -89,7 +89,7 @@ Partial Class ImageEditorForm
         Me.MenuItemViewActualSize = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripSeparator()
         Me.MenuItemViewPixelGrid = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ImageEditControl1 = New ImageEditControl()
+        Me.ImageEditControl1 = New ImageEditor()
         Me.GuiManager1 = New AeroGlassExtender()
         Me.ToolStrip1.SuspendLayout()
         Me.StatusStrip1.SuspendLayout()
@@ -495,13 +495,13 @@ Partial Class ImageEditorForm
         Me.ImageEditControl1.ColorSecondary = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         resources.ApplyResources(Me.ImageEditControl1, "ImageEditControl1")
         Me.ImageEditControl1.DropShadow = False
-        Me.ImageEditControl1.MouseCoordinates = 0.1R
-        Me.ImageEditControl1.NewImage = Nothing
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Select
+        Me.ImageEditControl1.FillTolerance = 0.1R
+        Me.ImageEditControl1.CanvasImage = Nothing
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Select
         Me.ImageEditControl1.Name = "ImageEditControl1"
-        Me.ImageEditControl1.PenSize = 1
-        Me.ImageEditControl1.PixelGrid = False
-        Me.ImageEditControl1.ShapeType = ImageEditControl.ImageEditMode.Rectangle
+        Me.ImageEditControl1.BorderWidth = 1
+        Me.ImageEditControl1.ShowPixelGrid = False
+        Me.ImageEditControl1.ShapeType = ImageEditor.ShapeKind.Rectangle
         Me.ImageEditControl1.Zoom = 1.0R
         '
         'GuiManager1
@@ -540,7 +540,7 @@ Partial Class ImageEditorForm
     Friend WithEvents ToolStripButtonEmail As System.Windows.Forms.ToolStripButton
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents PanelSide As System.Windows.Forms.Panel
-    Friend WithEvents ImageEditControl1 As ImageEditControl
+    Friend WithEvents ImageEditControl1 As ImageEditor
     Friend WithEvents ToolStripButtonPrint As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripButtonCancel As System.Windows.Forms.ToolStripButton

@@ -31,7 +31,7 @@ Partial Public NotInheritable Class ImageEditorForm
 
         ' The control gets the image before it is disposed here, so the caller hands over
         ' ownership and must not use sourceImage after constructing the form.
-        Me.ImageEditControl1.NewImage = sourceImage
+        Me.ImageEditControl1.CanvasImage = sourceImage
         sourceImage.Dispose()
 
         ' Called directly to fill in the size label. It later runs from ImageSizeChanged and after
@@ -42,7 +42,7 @@ Partial Public NotInheritable Class ImageEditorForm
 
         Me.ImageEditControl1.DropShadow = My.Settings.ImageEditDropShadow
         Me.ImageEditControl1.AntiAlias = My.Settings.ImageEditAntiAlias
-        Me.ImageEditControl1.PixelGrid = My.Settings.ImageEditPixelGrid
+        Me.ImageEditControl1.ShowPixelGrid = My.Settings.ImageEditPixelGrid
 
         AeroGlassExtender.ApplyRenderer(Me.ToolStrip2)
 
@@ -125,7 +125,7 @@ Partial Public NotInheritable Class ImageEditorForm
         If Not Control.MouseButtons = Windows.Forms.MouseButtons.None Then
             Return
         End If
-        If Me.ImageEditControl1.IsEditingText Then
+        If Me.ImageEditControl1.HasText() Then
             Return
         End If
         If e.Alt Then
@@ -187,16 +187,16 @@ Partial Public NotInheritable Class ImageEditorForm
         ' location and size. Otherwise it shows the cursor position. This method is also called
         ' with Nothing arguments, so it must not use sender or e.
         If Not Control.MouseButtons = Windows.Forms.MouseButtons.None AndAlso _
-          Not Me.ImageEditControl1.SelectionRectangle.Width = 0 AndAlso _
-          Not Me.ImageEditControl1.SelectionRectangle.Height = 0 Then
+          Not Me.ImageEditControl1.SelectionRegion.Width = 0 AndAlso _
+          Not Me.ImageEditControl1.SelectionRegion.Height = 0 Then
 
             strTrueMouseLocation = String.Format(ResourceStringReader.LookupString(517482064), _
-              Me.ConverterPoint.ConvertToString(Me.ImageEditControl1.SelectionRectangle.Location), _
-              Me.ImageEditControl1.SelectionRectangle.Size.Width, _
-              Me.ImageEditControl1.SelectionRectangle.Size.Height)
+              Me.ConverterPoint.ConvertToString(Me.ImageEditControl1.SelectionRegion.Location), _
+              Me.ImageEditControl1.SelectionRegion.Size.Width, _
+              Me.ImageEditControl1.SelectionRegion.Size.Height)
 
         Else
-            strTrueMouseLocation = Me.ConverterPoint.ConvertToString(Me.ImageEditControl1.CursorLocation)
+            strTrueMouseLocation = Me.ConverterPoint.ConvertToString(Me.ImageEditControl1.ImageCursorPosition)
 
         End If
 
@@ -268,7 +268,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
       ToolStripButtonToolSelect.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Select
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Select
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolSelect)
 
     End Sub
@@ -276,7 +276,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolZoom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
       ToolStripButtonToolZoom.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Zoom
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Zoom
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolZoom)
         ' The popup is queued to open after the click has finished, rather than from inside the
         ' click handler.
@@ -315,7 +315,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolDraw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
       ToolStripButtonToolDraw.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Draw
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Draw
 
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolDraw)
         UiDispatcher.InvokeLater(New EventHandler(AddressOf Me.ToolStripButtonToolDraw_MouseHover), Nothing, Nothing)
@@ -335,7 +335,7 @@ Partial Public NotInheritable Class ImageEditorForm
         bShowing = True
         Dim popup As New ShadowAntiAliasPopup()
         popup.BackColor = Me.BackColor
-        popup.SetSize(Me.ImageEditControl1.PenSize)
+        popup.SetSize(Me.ImageEditControl1.BorderWidth)
         popup.SetAntiAlias(Me.ImageEditControl1.AntiAlias)
         popup.SetDropShadow(Me.ImageEditControl1.DropShadow)
         Dim x As Integer = Me.ToolStripButtonToolDraw.Bounds.X
@@ -346,7 +346,7 @@ Partial Public NotInheritable Class ImageEditorForm
         PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetComboBoxes())
         ' The settings are read back only after ShowPopup returns. Anti-alias and drop shadow are
         ' stored in the settings, but the pen size is not.
-        Me.ImageEditControl1.PenSize = popup.GetSize()
+        Me.ImageEditControl1.BorderWidth = popup.GetSize()
         Me.ImageEditControl1.AntiAlias = popup.GetAntiAlias()
         Me.ImageEditControl1.DropShadow = popup.GetDropShadow()
         My.Settings.ImageEditAntiAlias = popup.GetAntiAlias()
@@ -358,7 +358,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolEyedrop_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         ToolStripButtonToolEyedrop.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Eyedrop
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Eyedrop
 
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolEyedrop)
 
@@ -367,7 +367,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolLine_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
       ToolStripButtonToolLine.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Line
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Line
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolLine)
         UiDispatcher.InvokeLater(New EventHandler(AddressOf Me.ToolStripButtonToolLine_MouseHover), Nothing, Nothing)
 
@@ -387,7 +387,7 @@ Partial Public NotInheritable Class ImageEditorForm
         ' For the line tool, SetZoomValue and GetZoomValue carry the pen size.
         Dim popup As New ZoomControl()
         popup.BackColor = Me.BackColor
-        popup.SetZoomValue(Me.ImageEditControl1.PenSize)
+        popup.SetZoomValue(Me.ImageEditControl1.BorderWidth)
         popup.SetAntiAlias(Me.ImageEditControl1.AntiAlias)
         popup.SetDropShadowChecked(Me.ImageEditControl1.DropShadow)
         Dim x As Integer = Me.ToolStripButtonToolLine.Bounds.X
@@ -396,7 +396,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Dim rgnPopup As New Region(New Rectangle(ptPopup, popup.Size))
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolLine.Bounds))
         PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetZoomComboBoxes())
-        Me.ImageEditControl1.PenSize = popup.GetZoomValue()
+        Me.ImageEditControl1.BorderWidth = popup.GetZoomValue()
         Me.ImageEditControl1.AntiAlias = popup.IsAntiAliasChecked()
         Me.ImageEditControl1.DropShadow = popup.IsDropShadowChecked()
         My.Settings.ImageEditDropShadow = popup.IsDropShadowChecked()
@@ -408,7 +408,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolFill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
       ToolStripButtonToolFill.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Fill
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Fill
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolFill)
 
     End Sub
@@ -416,7 +416,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolErase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
       ToolStripButtonToolErase.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Erase
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Erase
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolErase)
 
         UiDispatcher.InvokeLater(New EventHandler(AddressOf Me.ToolStripButtonToolErase_MouseHover), Nothing, Nothing)
@@ -436,7 +436,7 @@ Partial Public NotInheritable Class ImageEditorForm
         bShowing = True
         Dim popup As New ErasePopup()
         popup.BackColor = Me.BackColor
-        popup.SetSize(Me.ImageEditControl1.PenSize)
+        popup.SetSize(Me.ImageEditControl1.BorderWidth)
         Dim x As Integer = Me.ToolStripButtonToolErase.Bounds.X
         Dim ptPopup As New Point(x, Me.ToolStripButtonToolErase.Bounds.Bottom)
         ptPopup = Me.ToolStrip2.PointToScreen(ptPopup)
@@ -444,7 +444,7 @@ Partial Public NotInheritable Class ImageEditorForm
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolErase.Bounds))
         PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetComboBoxes())
         ' The erase popup changes only the pen size, and nothing is stored in the settings.
-        Me.ImageEditControl1.PenSize = popup.GetSize()
+        Me.ImageEditControl1.BorderWidth = popup.GetSize()
         bShowing = False
 
     End Sub
@@ -452,7 +452,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolText_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
       ToolStripButtonToolText.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Text
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Text
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolText)
 
         UiDispatcher.InvokeLater(New EventHandler(AddressOf Me.ToolStripButtonToolText_MouseHover), Nothing, Nothing)
@@ -486,7 +486,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonToolShape_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         ToolStripButtonToolShape.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Shape
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Shape
 
         ToolStripButtonCheckedChange(Me.ToolStripButtonToolShape)
 
@@ -507,7 +507,7 @@ Partial Public NotInheritable Class ImageEditorForm
         bShowing = True
         Dim popup As New ShapeToolPanel(Me.ImageEditControl1)
         popup.BackColor = Me.BackColor
-        popup.SetSize(Me.ImageEditControl1.PenSize)
+        popup.SetSize(Me.ImageEditControl1.BorderWidth)
         popup.SetAntiAlias(Me.ImageEditControl1.AntiAlias)
         popup.SetDropShadow(Me.ImageEditControl1.DropShadow)
         Dim x As Integer = Me.ToolStripButtonToolShape.Bounds.X
@@ -516,7 +516,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Dim rgnPopup As New Region(New Rectangle(ptPopup, popup.Size))
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolShape.Bounds))
         PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetSizeComboBoxes())
-        Me.ImageEditControl1.PenSize = popup.GetSize()
+        Me.ImageEditControl1.BorderWidth = popup.GetSize()
         Me.ImageEditControl1.AntiAlias = popup.GetAntiAlias()
         Me.ImageEditControl1.DropShadow = popup.GetDropShadow()
         My.Settings.ImageEditAntiAlias = popup.GetAntiAlias()
@@ -529,7 +529,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripButtonPixelate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
     ToolStripButtonPixelate.Click
 
-        Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Pixelate
+        Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Pixelate
 
         ToolStripButtonCheckedChange(Me.ToolStripButtonPixelate)
     End Sub
@@ -598,7 +598,7 @@ Partial Public NotInheritable Class ImageEditorForm
                 Case 8
                     imgFormat = ImageFormat.Wmf
             End Select
-            img = Me.ImageEditControl1.GetImage()
+            img = Me.ImageEditControl1.CanvasImage
             img.Save(fileName, imgFormat)
             img.Dispose()
             ' The editor closes only after a successful save. On an exception it stays open with
@@ -623,7 +623,7 @@ Partial Public NotInheritable Class ImageEditorForm
 
         Dim dlg As PrintDialog
         Dim doc As ImagePrintDocument
-        Dim img As Image = Me.ImageEditControl1.GetImage()
+        Dim img As Image = Me.ImageEditControl1.CanvasImage
         doc = New ImagePrintDocument(img)
         dlg = New PrintDialog()
         dlg.UseEXDialog = True
@@ -642,7 +642,7 @@ Partial Public NotInheritable Class ImageEditorForm
             ' The image is written to a fixed file in local application data for the mail step,
             ' then deleted.
             Dim filePath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), ResourceStringReader.LookupString(517481752))
-            Dim img As Image = Me.ImageEditControl1.GetImage()
+            Dim img As Image = Me.ImageEditControl1.CanvasImage
             img.Save(filePath, ImageFormat.Png)
             img.Dispose()
             ShareService.SendEmail(filePath, String.Empty)
@@ -701,37 +701,37 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub MenuItemImageRotate180_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
       MenuItemImageRotate180.Click
 
-        Me.ImageEditControl1.RotateImage180()
+        Me.ImageEditControl1.Rotate180()
     End Sub
 
     Private Sub MenuItemImageRotate270_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
       MenuItemImageRotate270.Click
 
-        Me.ImageEditControl1.RotateImage270()
+        Me.ImageEditControl1.Rotate90CCW()
     End Sub
 
     Private Sub MenuItemImageRotate90_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
       MenuItemImageRotate90.Click
 
-        Me.ImageEditControl1.RotateImage90()
+        Me.ImageEditControl1.Rotate90CW()
     End Sub
 
     Private Sub MenuItemImageFlipVertical_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         MenuItemImageFlipVertical.Click
 
-        Me.ImageEditControl1.FlipImageVertical()
+        Me.ImageEditControl1.FlipVertical()
     End Sub
 
     Private Sub MenuItemImageFlipHorizontal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         MenuItemImageFlipHorizontal.Click
 
-        Me.ImageEditControl1.FlipImageHorizontal()
+        Me.ImageEditControl1.FlipHorizontal()
     End Sub
 
     Private Sub MenuItemImageBlackWhite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         MenuItemEffectsBlackWhite.Click
 
-        Me.ImageEditControl1.MakeSelectionBlackAndWhite()
+        Me.ImageEditControl1.ConvertToGrayscale()
     End Sub
 
     Private Sub MenuItemImageCanvasSize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
@@ -739,13 +739,13 @@ Partial Public NotInheritable Class ImageEditorForm
 
         Try
             Dim dlg As ImageResizeDialog
-            Dim img As Image = Me.ImageEditControl1.GetImage()
+            Dim img As Image = Me.ImageEditControl1.CanvasImage
             dlg = New ImageResizeDialog(img)
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim newImage As Image = dlg.ResizeImage(img)
                 ' The new image is disposed right after ReplaceImage. The working image from
                 ' GetImage is disposed whether or not the dialog was confirmed.
-                Me.ImageEditControl1.ReplaceImage(newImage, False)
+                Me.ImageEditControl1.SetImage(newImage, False)
                 newImage.Dispose()
             End If
             dlg.Dispose()
@@ -762,11 +762,11 @@ Partial Public NotInheritable Class ImageEditorForm
 
         Try
             Dim dlg As ImageResizeDialog2
-            Dim img As Image = Me.ImageEditControl1.GetImage()
+            Dim img As Image = Me.ImageEditControl1.CanvasImage
             dlg = New ImageResizeDialog2(img)
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim newImage As Image = dlg.ResizeImage(img)
-                Me.ImageEditControl1.ReplaceImage(newImage, False)
+                Me.ImageEditControl1.SetImage(newImage, False)
                 newImage.Dispose()
             End If
             dlg.Dispose()
@@ -780,7 +780,7 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub MenuItemImageCrop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         MenuItemImageCropToSelection.Click
 
-        Me.ImageEditControl1.CropImageToSelection()
+        Me.ImageEditControl1.CropToSelection()
     End Sub
 
 #End Region
@@ -790,8 +790,8 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub MenuItemEdit_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemEdit.DropDownOpening
         Me.MenuItemEditUndo.Enabled = Me.ImageEditControl1.CanUndo
         Me.MenuItemEditRedo.Enabled = Me.ImageEditControl1.CanRedo
-        Me.MenuItemEditCut.Enabled = Me.ImageEditControl1.CanCut()
-        Me.MenuItemEditCopy.Enabled = Me.ImageEditControl1.CanCopy()
+        Me.MenuItemEditCut.Enabled = Me.ImageEditControl1.CanCut
+        Me.MenuItemEditCopy.Enabled = Me.ImageEditControl1.CanCopy
         Me.MenuItemEditPaste.Enabled = Me.ImageEditControl1.CanPaste
         Me.MenuItemEditDelete.Enabled = Me.ImageEditControl1.CanDelete
     End Sub
@@ -948,15 +948,15 @@ Partial Public NotInheritable Class ImageEditorForm
 
     Private Sub MenuItemView_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemView.DropDownOpening
 
-        Me.MenuItemViewPixelGrid.Checked = Me.ImageEditControl1.PixelGrid
+        Me.MenuItemViewPixelGrid.Checked = Me.ImageEditControl1.ShowPixelGrid
 
         Me.MenuItemViewZoomIn.Enabled = Me.ImageEditControl1.Zoom > 0.1R
         Me.MenuItemViewZoomOut.Enabled = Me.ImageEditControl1.Zoom < 10.0R
 
-        Dim rectImage As Rectangle = Me.ImageEditControl1.SelectionRectangle
+        Dim rectImage As Rectangle = Me.ImageEditControl1.SelectionRegion
 
         ' Zoom to selection needs the select tool and a selection with positive width and height.
-        Me.MenuItemViewZoomToSelection.Enabled = Me.ImageEditControl1.ToolType = ImageEditControl.ImageEditTool.Select AndAlso _
+        Me.MenuItemViewZoomToSelection.Enabled = Me.ImageEditControl1.ToolMode = ImageEditor.EditorTool.Select AndAlso _
           rectImage.Width > 0 AndAlso _
           rectImage.Height > 0
 
@@ -985,8 +985,8 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub MenuItemViewPixelGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemViewPixelGrid.Click
         ' The pixel grid toggle is stored in the settings at once, and the View menu check mark is
         ' refreshed from the control on opening.
-        Me.ImageEditControl1.PixelGrid = Not Me.ImageEditControl1.PixelGrid
-        My.Settings.ImageEditPixelGrid = Me.ImageEditControl1.PixelGrid
+        Me.ImageEditControl1.ShowPixelGrid = Not Me.ImageEditControl1.ShowPixelGrid
+        My.Settings.ImageEditPixelGrid = Me.ImageEditControl1.ShowPixelGrid
     End Sub
 
 #End Region

@@ -1,9 +1,9 @@
 Public NotInheritable Class ShapeToolPanel
 
-    Private m_EditMode As ImageEditControl.ImageEditMode = ImageEditControl.ImageEditMode.Rectangle
-    Private m_Parent As ImageEditControl
+    Private m_EditMode As ImageEditor.ShapeKind = ImageEditor.ShapeKind.Rectangle
+    Private m_Parent As ImageEditor
 
-    Public Sub New(ByVal ctrlParent As ImageEditControl)
+    Public Sub New(ByVal ctrlParent As ImageEditor)
         MyBase.New()
         InitializeComponent()
 
@@ -31,30 +31,30 @@ Public NotInheritable Class ShapeToolPanel
         m_Parent = ctrlParent
 
         'Set default tool
-        Select Case m_Parent.SelectedDrawToolType
+        Select Case m_Parent.ShapeType
 
             ' The click handlers read neither sender nor e, so calling them with Nothing selects
             ' the tool and checks its button. They write the mode back to m_Parent, so it must be
             ' set first. Any other mode leaves every shape button unchecked.
-            Case ImageEditControl.ImageEditMode.Rectangle
+            Case ImageEditor.ShapeKind.Rectangle
                 RectangleButton_Click(Nothing, Nothing)
 
-            Case ImageEditControl.ImageEditMode.FilledRectangle
+            Case ImageEditor.ShapeKind.FilledRectangle
                 FilledRectangleButton_Click(Nothing, Nothing)
 
-            Case ImageEditControl.ImageEditMode.Circle
+            Case ImageEditor.ShapeKind.Circle
                 CircleButton_Click(Nothing, Nothing)
 
-            Case ImageEditControl.ImageEditMode.FilledCircle
+            Case ImageEditor.ShapeKind.FilledCircle
                 FilledCircleButton_Click(Nothing, Nothing)
 
-            Case ImageEditControl.ImageEditMode.Arrow
+            Case ImageEditor.ShapeKind.Arrow
                 ArrowButton_Click(Nothing, Nothing)
 
-            Case ImageEditControl.ImageEditMode.RoundedRectangle
+            Case ImageEditor.ShapeKind.RoundedRectangle
                 RoundedRectangleButton_Click(Nothing, Nothing)
 
-            Case ImageEditControl.ImageEditMode.FilledRoundedRectangle
+            Case ImageEditor.ShapeKind.FilledRoundedRectangle
                 FilledRoundedRectangleButton_Click(Nothing, Nothing)
         End Select
 
@@ -129,38 +129,38 @@ Public NotInheritable Class ShapeToolPanel
     End Sub
 
     Private Sub RectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RectangleButton.Click
-        m_Parent.SelectedDrawToolType = ImageEditControl.ImageEditMode.Rectangle
+        m_Parent.ShapeType = ImageEditor.ShapeKind.Rectangle
         SetFocus(Me.RectangleButton)
     End Sub
 
     Private Sub ArrowButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArrowButton.Click
-        m_Parent.SelectedDrawToolType = ImageEditControl.ImageEditMode.Arrow
+        m_Parent.ShapeType = ImageEditor.ShapeKind.Arrow
         SetFocus(Me.ArrowButton)
     End Sub
 
     Private Sub FilledRectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilledRectangleButton.Click
-        m_Parent.SelectedDrawToolType = ImageEditControl.ImageEditMode.FilledRectangle
+        m_Parent.ShapeType = ImageEditor.ShapeKind.FilledRectangle
         SetFocus(Me.FilledRectangleButton)
     End Sub
 
     Private Sub RoundedRectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RoundedRectangleButton.Click
-        m_Parent.SelectedDrawToolType = ImageEditControl.ImageEditMode.RoundedRectangle
+        m_Parent.ShapeType = ImageEditor.ShapeKind.RoundedRectangle
         SetFocus(Me.RoundedRectangleButton)
     End Sub
 
 
     Private Sub CircleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CircleButton.Click
-        m_Parent.SelectedDrawToolType = ImageEditControl.ImageEditMode.Circle
+        m_Parent.ShapeType = ImageEditor.ShapeKind.Circle
         SetFocus(Me.CircleButton)
     End Sub
 
     Private Sub FilledRoundedRectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilledRoundedRectangleButton.Click
-        m_Parent.SelectedDrawToolType = ImageEditControl.ImageEditMode.FilledRoundedRectangle
+        m_Parent.ShapeType = ImageEditor.ShapeKind.FilledRoundedRectangle
         SetFocus(Me.FilledRoundedRectangleButton)
     End Sub
 
     Private Sub FilledCircleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilledCircleButton.Click
-        m_Parent.SelectedDrawToolType = ImageEditControl.ImageEditMode.FilledCircle
+        m_Parent.ShapeType = ImageEditor.ShapeKind.FilledCircle
         SetFocus(Me.FilledCircleButton)
     End Sub
 
