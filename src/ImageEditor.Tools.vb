@@ -77,6 +77,8 @@ Partial Public NotInheritable Class ImageEditor
         CommitText()
         CommitTempLayer()
         Dim pasted As Image = My.Computer.Clipboard.GetImage()
+        ' Mono reports an image on the clipboard that it cannot hand back.
+        If pasted Is Nothing Then Return
         m_imgTempLayer = New Bitmap(pasted)
         pasted.Dispose()
         Dim p As Point = ControlToImagePoint(Point.Empty)
@@ -385,6 +387,18 @@ Partial Public NotInheritable Class ImageEditor
 #End Region
 
 #Region "Text drawing"
+
+    ''' <summary>
+    ''' While text is being typed, every character and key reaches OnKeyPress and OnKeyUp instead
+    ''' of the form's mnemonics and focus keys.
+    ''' </summary>
+    Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+        Return HasText() OrElse MyBase.IsInputChar(charCode)
+    End Function
+
+    Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+        Return HasText() OrElse MyBase.IsInputKey(keyData)
+    End Function
 
     Partial Private NotInheritable Class Painter
 

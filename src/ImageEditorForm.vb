@@ -761,9 +761,9 @@ Partial Public NotInheritable Class ImageEditorForm
          MenuItemImageResize.Click
 
         Try
-            Dim dlg As ImageResizeDialog2
+            Dim dlg As GForm5
             Dim img As Image = Me.ImageEditControl1.CanvasImage
-            dlg = New ImageResizeDialog2(img)
+            dlg = New GForm5(img)
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim newImage As Image = dlg.ResizeImage(img)
                 Me.ImageEditControl1.SetImage(newImage, False)
