@@ -37,7 +37,7 @@ Partial Class GForm2
         Me.Label7 = New System.Windows.Forms.Label()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.ComboBoxAnchor = New System.Windows.Forms.ComboBox()
-        Me.AnchorControl1 = New AnchorControl()
+        Me.AnchorControl1 = New ToolbarPanel()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.ButtonCancel = New System.Windows.Forms.Button()
         Me.ButtonOK = New System.Windows.Forms.Button()
@@ -139,7 +139,7 @@ Partial Class GForm2
         '
         resources.ApplyResources(Me.AnchorControl1, "AnchorControl1")
         Me.AnchorControl1.Name = "AnchorControl1"
-        Me.AnchorControl1.SetContentAlignment(System.Drawing.ContentAlignment.MiddleCenter)
+        Me.AnchorControl1.setAlignment(System.Drawing.ContentAlignment.MiddleCenter)
         '
         'GroupBox2
         '
@@ -215,5 +215,5 @@ Partial Class GForm2
     Friend WithEvents ButtonCancel As System.Windows.Forms.Button
     Friend WithEvents ButtonOK As System.Windows.Forms.Button
     Friend WithEvents ComboBoxAnchor As System.Windows.Forms.ComboBox
-    Friend WithEvents AnchorControl1 As AnchorControl
+    Friend WithEvents AnchorControl1 As ToolbarPanel
 End Class

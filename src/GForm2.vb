@@ -26,7 +26,7 @@ Public NotInheritable Class GForm2
             Exit Sub
         End If
         noStack = True
-        Me.AnchorControl1.SetContentAlignment(Me.alignment)
+        Me.AnchorControl1.setAlignment(Me.alignment)
         Select Case Me.alignment
             Case ContentAlignment.TopLeft
                 Me.ComboBoxAnchor.SelectedIndex = 0
@@ -92,8 +92,8 @@ Public NotInheritable Class GForm2
         Me.UpdateAnchor()
     End Sub
 
-    Private Sub AnchorProperty_AnchorClicked(sender As Object, e As EventArgs) Handles AnchorControl1.AnchorClicked
-        Me.alignment = AnchorControl1.GetContentAlignment()
+    Private Sub AnchorProperty_AnchorClicked(sender As Object, e As EventArgs) Handles AnchorControl1.AnchorChanged
+        Me.alignment = AnchorControl1.getAlignment()
         Me.UpdateAnchor()
     End Sub
 

@@ -6,8 +6,8 @@ Public Class GForm5
     Public Sub New(ByVal image As Image)
         Me.InitializeComponent()
         ' init with original size
-        Me.NumericUpDownHeight.Value = image.Height
-        Me.NumericUpDownWidth.Value = image.Width
+        Me.NumericUpDownHeight.Value = Math.Min(image.Height, 5000)
+        Me.NumericUpDownWidth.Value = Math.Min(image.Width, 5000)
         ' The designer checks the percentage option, so this handler never fired; calling it
         ' disables width, height and the lock to match.
         Me.RadioButtonAbsolute_CheckedChanged(Nothing, Nothing)

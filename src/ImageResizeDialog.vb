@@ -2,8 +2,8 @@ Public NotInheritable Class ImageResizeDialog
     Dim AnchorValue As System.Drawing.ContentAlignment = Drawing.ContentAlignment.TopLeft
     Public Sub New(ByVal img As Drawing.Image)
         InitializeComponent()
-        NumericUpDownHeight.Value = img.Height
-        NumericUpDownWidth.Value = img.Width
+        NumericUpDownHeight.Value = Math.Min(img.Height, 5000)
+        NumericUpDownWidth.Value = Math.Min(img.Width, 5000)
         ' Brings the picker and the combo box in line with the starting TopLeft value, since the
         ' designer set the picker to MiddleCenter.
         ChangeAnchor()

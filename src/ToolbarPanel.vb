@@ -72,6 +72,66 @@ Partial Public NotInheritable Class ToolbarPanel
     End Sub
 
     ''' <summary>
+    ''' The alignment of each button, Button1 to Button9, row by row.
+    ''' </summary>
+    Private Shared ReadOnly ButtonAlignments() As ContentAlignment = {ContentAlignment.TopLeft, ContentAlignment.TopCenter, ContentAlignment.TopRight, ContentAlignment.MiddleLeft, ContentAlignment.MiddleCenter, ContentAlignment.MiddleRight, ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight}
+
+    ''' <summary>
+    ''' Raised when a button is clicked, after the alignment has changed; setAlignment does not raise it.
+    ''' </summary>
+    Public Custom Event AnchorChanged As ClickHandler
+        AddHandler(ByVal value As ClickHandler)
+            Me.buttonClickHandler = CType([Delegate].Combine(Me.buttonClickHandler, value), ClickHandler)
+        End AddHandler
+        RemoveHandler(ByVal value As ClickHandler)
+            Me.buttonClickHandler = CType([Delegate].Remove(Me.buttonClickHandler, value), ClickHandler)
+        End RemoveHandler
+        RaiseEvent(ByVal sender As Object, ByVal e As EventArgs)
+            If Me.buttonClickHandler IsNot Nothing Then
+                Me.buttonClickHandler.Invoke(sender, e)
+            End If
+        End RaiseEvent
+    End Event
+
+    Private Function GetButtons() As Button()
+        Return New Button() {Me.Button1, Me.Button2, Me.Button3, Me.Button4, Me.Button5, Me.Button6, Me.Button7, Me.Button8, Me.Button9}
+    End Function
+
+    ''' <summary>
+    ''' Shows ibuttonClick on the button of the current alignment and, on each of its neighbours,
+    ''' the image of the direction from it (the eight images in row order around the middle);
+    ''' buttons further away show none.
+    ''' </summary>
+    Private Sub InitializeButtons()
+        Dim buttons() As Button = Me.GetButtons()
+        Dim directions() As Image = {Me.irectSel, Me.iwindowSel, Me.idrawFree, Me.iline, Me.ibuttonClick, Me.irect, Me.iarrow, Me.ihighlighter, Me.iellipse}
+        Dim selected As Integer = Array.IndexOf(ButtonAlignments, Me.buttonAlign)
+        For i As Integer = 0 To 8
+            Dim rowOffset As Integer = i \ 3 - selected \ 3
+            Dim columnOffset As Integer = i Mod 3 - selected Mod 3
+            If Math.Abs(rowOffset) <= 1 AndAlso Math.Abs(columnOffset) <= 1 Then
+                buttons(i).Image = directions((rowOffset + 1) * 3 + columnOffset + 1)
+            Else
+                buttons(i).Image = Nothing
+            End If
+        Next
+    End Sub
+
+    Public Sub setAlignment(ByVal alignment As ContentAlignment)
+        Me.buttonAlign = alignment
+        Me.InitializeButtons()
+    End Sub
+
+    Public Function getAlignment() As ContentAlignment
+        Return Me.buttonAlign
+    End Function
+
+    Private Sub Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click, Button2.Click, Button3.Click, Button4.Click, Button5.Click, Button6.Click, Button7.Click, Button8.Click, Button9.Click
+        Me.setAlignment(ButtonAlignments(Array.IndexOf(Me.GetButtons(), sender)))
+        RaiseEvent AnchorChanged(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
     ''' The debugger steps over this method.
     ''' </summary>
     <System.Diagnostics.DebuggerNonUserCode()> _
