@@ -33,3 +33,35 @@ Friend NotInheritable Class MessageBoxWatcher
     End Sub
 
 End Class
+
+''' <summary>
+''' Works a modal dialog that the code under test opens: once a form of type T is open, a timer
+''' running inside its modal loop hands it to the given action.
+''' </summary>
+Friend NotInheritable Class ModalDriver(Of T As Form)
+    Implements IDisposable
+
+    Private WithEvents m_Timer As New Timer()
+    Private ReadOnly m_Action As Action(Of T)
+    Public Opened As Boolean = False
+
+    Public Sub New(ByVal action As Action(Of T))
+        m_Action = action
+        m_Timer.Interval = 50
+        m_Timer.Start()
+    End Sub
+
+    Private Sub Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_Timer.Tick
+        Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+        If dialog IsNot Nothing AndAlso dialog.Visible Then
+            m_Timer.Stop()
+            Opened = True
+            m_Action(dialog)
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Dispose()
+    End Sub
+
+End Class
