@@ -130,6 +130,160 @@ Public Module AppIcons
     ''' Captures the screen in the current capture mode and hands the image to the current output.
     ''' </summary>
     Public Sub Capture()
+        Try
+            Dim screen As Rectangle = SystemInformation.VirtualScreen
+            Dim shot As Image = Nothing
+            Dim screenImage As Image
+            Select Case CurrentCaptureMode
+                Case SelectionModeType.FullScreen
+                    shot = CopyScreen(screen)
+                Case SelectionModeType.ActiveWindow
+                    shot = CopyScreen(WindowEnumerator.GetForegroundWindowRectangle())
+                Case SelectionModeType.Region
+                    screenImage = CopyScreen(screen)
+                    Using picker As New RegionSelectForm(screenImage, Nothing)
+                        If picker.ShowDialog() = DialogResult.OK Then
+                            shot = CutOut(screenImage, {picker.SelectionRectangle})
+                        End If
+                    End Using
+                    screenImage.Dispose()
+                Case SelectionModeType.Window
+                    ' The windows are listed before the picker covers them.
+                    Dim windows As New WindowEnumerator()
+                    screenImage = CopyScreen(screen)
+                    Using picker As New frmSelectAWindow(screenImage, windows)
+                        If picker.ShowDialog() = DialogResult.OK Then
+                            ' Window bounds are screen coordinates; the image starts at the
+                            ' virtual screen's corner.
+                            Dim parts As New List(Of Rectangle)
+                            For Each window As WindowEnumerator.WindowEntry In picker.SelectedWindows
+                                Dim part As Rectangle = window.GetScreenRectangle()
+                                part.Offset(-screen.X, -screen.Y)
+                                parts.Add(part)
+                            Next
+                            shot = CutOut(screenImage, parts)
+                        End If
+                    End Using
+                    screenImage.Dispose()
+            End Select
+
+            If shot IsNot Nothing Then SendToOutput(shot)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, My.Application.Info.ProductName, MessageBoxButtons.OK)
+        End Try
     End Sub
+
+    ''' <summary>
+    ''' Copies a rectangle of the screen into a new image, with the mouse cursor drawn where it
+    ''' stands when IncludeCursor is set.
+    ''' </summary>
+    Private Function CopyScreen(ByVal bounds As Rectangle) As Image
+        Dim shot As New Bitmap(bounds.Width, bounds.Height)
+        Using g As Graphics = Graphics.FromImage(shot)
+            g.CopyFromScreen(bounds.Location, Point.Empty, bounds.Size)
+            If IncludeCursor Then
+                Dim pointer As Cursor = If(Cursor.Current, Cursors.Default)
+                pointer.Draw(g, New Rectangle(Cursor.Position.X - bounds.X - pointer.HotSpot.X, Cursor.Position.Y - bounds.Y - pointer.HotSpot.Y, SystemInformation.CursorSize.Width, SystemInformation.CursorSize.Height))
+            End If
+        End Using
+        Return shot
+    End Function
+
+    ''' <summary>
+    ''' Copies the parts of an image into a new image that just holds them all; what lies between
+    ''' the parts stays transparent.
+    ''' </summary>
+    Private Function CutOut(ByVal source As Image, ByVal parts As IList(Of Rectangle)) As Image
+        Dim bounds As Rectangle = parts(0)
+        For Each part As Rectangle In parts
+            bounds = Rectangle.Union(bounds, part)
+        Next
+        Dim shot As New Bitmap(bounds.Width, bounds.Height)
+        Using g As Graphics = Graphics.FromImage(shot)
+            For Each part As Rectangle In parts
+                g.DrawImage(source, New Rectangle(part.X - bounds.X, part.Y - bounds.Y, part.Width, part.Height), part, GraphicsUnit.Pixel)
+            Next
+        End Using
+        Return shot
+    End Function
+
+    ''' <summary>
+    ''' Hands the image to the output chosen in the options.
+    ''' </summary>
+    Private Sub SendToOutput(ByVal shot As Image)
+        Select Case OutputMode
+            Case ImageOutputModeType.Clipboard
+                Clipboard.SetImage(shot)
+            Case ImageOutputModeType.Printer
+                ' As the editor's Print button does.
+                Using doc As New ImagePrintDocument(shot), dlg As New PrintDialog()
+                    dlg.UseEXDialog = True
+                    dlg.Document = doc
+                    If dlg.ShowDialog() = DialogResult.OK Then doc.Print()
+                End Using
+                shot.Dispose()
+            Case ImageOutputModeType.SaveAs
+                Using dlg As New SaveFileDialog()
+                    dlg.DefaultExt = My.Settings.ImageOutputSaveImageFormat
+                    If dlg.ShowDialog() = DialogResult.OK Then
+                        shot.Save(dlg.FileName, GetImageFormat(IO.Path.GetExtension(dlg.FileName).TrimStart("."c)))
+                    End If
+                End Using
+                shot.Dispose()
+            Case ImageOutputModeType.SaveDirect
+                shot.Save(GetSaveDirectFileName(DateTime.Now), GetImageFormat(My.Settings.ImageOutputSaveImageFormat))
+                shot.Dispose()
+            Case Else
+                ' TODO: ImageEditor (ImageEditorForm, ended by its own Save or Cancel) and Email
+                ' (ShareService.SendEmail, as the editor's E-mail button) are joined with the editor.
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' The image format for a name that OptionsDialog stores; png for any other name.
+    ''' </summary>
+    Private Function GetImageFormat(ByVal name As String) As Imaging.ImageFormat
+        Select Case name.ToLowerInvariant()
+            Case "bmp"
+                Return Imaging.ImageFormat.Bmp
+            Case "tiff"
+                Return Imaging.ImageFormat.Tiff
+            Case "gif"
+                Return Imaging.ImageFormat.Gif
+            Case "jpg"
+                Return Imaging.ImageFormat.Jpeg
+            Case "wmf"
+                Return Imaging.ImageFormat.Wmf
+            Case "emf"
+                Return Imaging.ImageFormat.Emf
+            Case "ico"
+                Return Imaging.ImageFormat.Icon
+            Case Else
+                Return Imaging.ImageFormat.Png
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' The path in ImageOutputSaveDirectory named by ImageOutputSaveFilename, its tokens replaced:
+    ''' %yyyy% or %YYYY% the year, %MM% the month, %dd% or %DD% the day, %HH% %mm% %ss% the time,
+    ''' %sss% the milliseconds, %appDir% the program's folder, and %NUM% the first number from 1
+    ''' up that names no existing file.
+    ''' </summary>
+    Friend Function GetSaveDirectFileName(ByVal time As DateTime) As String
+        Dim fileName As String = My.Settings.ImageOutputSaveFilename _
+            .Replace("%yyyy%", time.ToString("yyyy")).Replace("%YYYY%", time.ToString("yyyy")) _
+            .Replace("%MM%", time.ToString("MM")).Replace("%dd%", time.ToString("dd")).Replace("%DD%", time.ToString("dd")) _
+            .Replace("%HH%", time.ToString("HH")).Replace("%mm%", time.ToString("mm")).Replace("%ss%", time.ToString("ss")) _
+            .Replace("%sss%", time.ToString("fff")).Replace("%appDir%", Application.StartupPath)
+        Dim filePath As String = IO.Path.Combine(My.Settings.ImageOutputSaveDirectory, fileName)
+        If filePath.Contains("%NUM%") Then
+            Dim num As Integer = 1
+            Do While IO.File.Exists(filePath.Replace("%NUM%", num.ToString()))
+                num += 1
+            Loop
+            filePath = filePath.Replace("%NUM%", num.ToString())
+        End If
+        Return filePath
+    End Function
 
 End Module

@@ -82,6 +82,125 @@ Partial Public NotInheritable Class RegionSelectForm
 
     End Sub
 
+    ''' <summary>
+    ''' Shows the captured image over the whole virtual screen, in rectangle selection mode.
+    ''' </summary>
+    ''' <param name="capturedImage">Image that has to be captured</param>
+    Public Sub New(ByVal capturedImage As Image)
+        MyBase.New()
+        Me.screenPict = capturedImage
+        Me.rectList = New List(Of WindowEnumerator.WindowEntry)
+        Me.myPen = New Pen(Color.Red)
+        Me.GreenBrush2 = New Pen(Color.LimeGreen)
+        ' Translucent black darkens the screen outside the selection.
+        Me.myBrush = New SolidBrush(Color.FromArgb(100, Color.Black))
+
+        ' Borderless and at the virtual screen's corner, so that the image lines up with the
+        ' screen one to one.
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.StartPosition = FormStartPosition.Manual
+        Me.Bounds = New Rectangle(SystemInformation.VirtualScreen.Location, capturedImage.Size)
+        Me.ShowInTaskbar = False
+        Me.TopMost = True
+        Cursor = Cursors.Cross
+        Me.SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer, True)
+
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            BringWindowToTop(Me.Handle)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The rectangle dragged in rectangle selection mode, in client coordinates, which are the
+    ''' captured image's. Read it when the dialog result is OK.
+    ''' </summary>
+    Public ReadOnly Property SelectionRectangle() As Rectangle
+        Get
+            Return Me.ptMouse
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Sizes the tooltip box to its title and text with the fonts and margins OnPaint uses, and
+    ''' docks it at the top left.
+    ''' </summary>
+    Private Sub InitializeToolTips()
+        Dim fntTitle As New Font(Me.Font.Name, 12, FontStyle.Bold)
+        Dim fnt As New Font(Me.Font.Name, 12, FontStyle.Regular)
+        Dim titleSize As Size = TextRenderer.MeasureText(toolTipTitle, fntTitle)
+        Dim textSize As Size = TextRenderer.MeasureText(toolTipText, fnt)
+        ' 20 pixels on the left and 18 on top as OnPaint leaves them; the frame takes 10 on the
+        ' right and at the bottom.
+        Me.captureBox = New Rectangle(0, 0, Math.Max(titleSize.Width, textSize.Width) + 34, 18 + fntTitle.Height + 2 + textSize.Height + 12)
+        Me.anchor = AnchorStyles.Top
+        fntTitle.Dispose()
+        fnt.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' For example, (50,40,-30,-20) becomes (20,20,30,20).
+    ''' </summary>
+    Private Shared Function GetNormRect(ByVal rect As Rectangle) As Rectangle
+        Return Rectangle.FromLTRB(Math.Min(rect.Left, rect.Right), Math.Min(rect.Top, rect.Bottom), Math.Max(rect.Left, rect.Right), Math.Max(rect.Top, rect.Bottom))
+    End Function
+
+    ''' <summary>
+    ''' Ends the selection with OK when accepted and Cancel otherwise. Only the first call counts,
+    ''' so OnLostFocus firing during Close does not overwrite the result.
+    ''' </summary>
+    Private Sub UpdateSelection(ByVal accepted As Boolean)
+        If Me.screenRect Then Return
+
+        ' Set before Refresh, so the last paint shows only the screenshot.
+        Me.screenRect = True
+        Me.Refresh()
+        If accepted Then
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Else
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        End If
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Draws a rounded frame band with a gradient, with outer corners of 25 px diameter and inner
+    ''' corners of 15 px. fillInner fills the inside for text; without it the inside stays seen.
+    ''' </summary>
+    Private Sub DrawOptionsToolBar(ByVal gr As Graphics, ByVal rect As Rectangle, ByVal fillInner As Boolean)
+        gr.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
+        Dim brush As New SolidBrush(Color.FromArgb(240, 248, 255))
+        Dim pen As New Pen(Color.FromArgb(98, 98, 128), 4)
+        Dim brush2 As New System.Drawing.Drawing2D.LinearGradientBrush(rect, Color.FromArgb(110, 110, 139), Color.FromArgb(126, 126, 155), System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
+        rect.Inflate(-2, -2)
+        Dim outerPath As New System.Drawing.Drawing2D.GraphicsPath()
+        outerPath.AddArc(rect.Left, rect.Bottom - 25, 25, 25, 90.0F, 90.0F)
+        outerPath.AddArc(rect.Left, rect.Top, 25, 25, 180.0F, 90.0F)
+        outerPath.AddArc(rect.Right - 25, rect.Top, 25, 25, 270.0F, 90.0F)
+        outerPath.AddArc(rect.Right - 25, rect.Bottom - 25, 25, 25, 0, 90.0F)
+        outerPath.CloseFigure()
+        rect.Inflate(-8, -8)
+        Dim innerPath As New System.Drawing.Drawing2D.GraphicsPath()
+        innerPath.AddArc(rect.Left, rect.Bottom - 15, 15, 15, 90.0F, 90.0F)
+        innerPath.AddArc(rect.Left, rect.Top, 15, 15, 180.0F, 90.0F)
+        innerPath.AddArc(rect.Right - 15, rect.Top, 15, 15, 270.0F, 90.0F)
+        innerPath.AddArc(rect.Right - 15, rect.Bottom - 15, 15, 15, 0, 90.0F)
+        innerPath.CloseFigure()
+
+        Dim frameRegion As New Region(outerPath)
+        frameRegion.Exclude(innerPath)
+        If fillInner Then gr.FillPath(brush, innerPath)
+        gr.FillRegion(brush2, frameRegion)
+        gr.DrawPath(pen, outerPath)
+        gr.DrawPath(pen, innerPath)
+
+        frameRegion.Dispose()
+        outerPath.Dispose()
+        innerPath.Dispose()
+        brush.Dispose()
+        pen.Dispose()
+        brush2.Dispose()
+    End Sub
+
 #Region " Paint Handler - Draws Toolstrip and ToolTip "
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         Dim rc As Rectangle, gr As Graphics = e.Graphics
@@ -347,6 +466,41 @@ Partial Public NotInheritable Class RegionSelectForm
         ' Reached only for buttons other than the right button.
         MyBase.OnMouseDown(e)
 
+    End Sub
+#End Region
+
+#Region " MouseMove Handler "
+    Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        If Me.windowSorter IsNot Nothing Then
+            ' The window under the mouse gets the hover frame.
+            Me.handleRect = Me.windowSorter.FindBestRectInList(Me.PointToScreen(e.Location))
+        Else
+            ' While the left button is held the selection follows the mouse. OnPaint normalizes
+            ' it.
+            If e.Button = MouseButtons.Left Then
+                Me.ptMouse.Width = e.X - Me.ptMouse.X
+                Me.ptMouse.Height = e.Y - Me.ptMouse.Y
+            End If
+
+            ' The 150x150 magnifier shows the point under the mouse. It sits to the lower right
+            ' of the mouse, or on the other side where the screen ends, with its caption on the
+            ' side toward the mouse.
+            Me.ptTop = e.Location
+            Me.magRect = New Rectangle(e.X + 20, e.Y + 20, 150, 150)
+            If Me.magRect.Right > Me.ClientSize.Width Then Me.magRect.X = e.X - 170
+            If Me.magRect.Bottom > Me.ClientSize.Height Then Me.magRect.Y = e.Y - 170
+            Me.fAPressed = (Me.magRect.Y > e.Y)
+        End If
+
+        ' The tooltip moves to the opposite corner when the mouse comes over it.
+        Dim box As Rectangle = Me.captureBox
+        If Me.anchor = AnchorStyles.Bottom Then box.Location = New Point(Me.Width - box.Width, Me.Height - box.Height)
+        If box.Contains(e.Location) Then
+            Me.anchor = If(Me.anchor = AnchorStyles.Bottom, AnchorStyles.Top, AnchorStyles.Bottom)
+        End If
+
+        Me.Invalidate()
+        MyBase.OnMouseMove(e)
     End Sub
 #End Region
 

@@ -114,6 +114,15 @@ Partial Public NotInheritable Class WindowEnumerator
             Me.Handle = hWnd
             Me.minimized = minimized
         End Sub
+
+        ''' <summary>
+        ''' The window's bounds in screen coordinates, or an empty rectangle for a minimized
+        ''' window, which has no area on the screen to pick.
+        ''' </summary>
+        Public Function GetScreenRectangle() As Rectangle
+            If Me.minimized Then Return Rectangle.Empty
+            Return Me.boundRect
+        End Function
     End Class
 
 #End Region
@@ -135,6 +144,27 @@ Partial Public NotInheritable Class WindowEnumerator
         EnumWindows(AddressOf EnumWindowsCallback, 0)
     End Sub
 
+    ''' <summary>
+    ''' Returns the window that is seen at the given screen point, or Nothing. EnumWindows lists
+    ''' the windows from the top of the Z order down, so the first window that holds the point
+    ''' is the one on top.
+    ''' </summary>
+    Public Function FindBestRectInList(ByVal pt As Point) As WindowEntry
+        For Each item As WindowEntry In Me.rectList
+            If item.GetScreenRectangle().Contains(pt) Then Return item
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Returns the screen rectangle of the foreground window.
+    ''' </summary>
+    Public Shared Function GetForegroundWindowRectangle() As Rectangle
+        Dim rect As WindowRect
+        GetWindowRect(GetForegroundWindow(), rect)
+        Return Rectangle.FromLTRB(rect.Left, rect.Top, rect.Right, rect.Bottom)
+    End Function
+
 #End Region
 
 #Region " Callback "
@@ -144,6 +174,25 @@ Partial Public NotInheritable Class WindowEnumerator
     ''' </summary>
     Private Delegate Function EnumWindowsProc(ByVal hWnd As IntPtr, ByVal lParam As Integer) As Integer
     Private Delegate Function EnumChildWindowsProc(ByVal hWnd As IntPtr, ByVal lParam As Integer) As Integer
+
+    ' ShowCmd of WindowPlacement for a minimized window.
+    Private Const SW_SHOWMINIMIZED As Integer = 2
+
+    ''' <summary>
+    ''' Stores each visible top-level window with its bounds, its parent and whether it is
+    ''' minimized. Returns nonzero so that the enumeration goes on.
+    ''' </summary>
+    Private Function EnumWindowsCallback(ByVal hWnd As IntPtr, ByVal lParam As Integer) As Integer
+        If IsWindowVisible(hWnd) <> 0 Then
+            Dim rect As WindowRect
+            GetWindowRect(hWnd, rect)
+            Dim placement As New WindowPlacement()
+            placement.Length = Marshal.SizeOf(placement)
+            GetWindowPlacement(CUInt(hWnd.ToInt64()), placement)
+            Me.rectList.Add(New WindowEntry(hWnd, GetParent(hWnd), Rectangle.FromLTRB(rect.Left, rect.Top, rect.Right, rect.Bottom), placement.ShowCmd = SW_SHOWMINIMIZED))
+        End If
+        Return 1
+    End Function
 
 #Region " struct WindowPlacement "
 

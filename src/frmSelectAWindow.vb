@@ -2,11 +2,11 @@ Public Class frmSelectAWindow
 
     Private screenshot As Image
     Private confirmed As Boolean
-    Private wind As WindowFinder
-    Private listWindows As List(Of WindowFinder.WindowInfo)
+    Private wind As WindowEnumerator
+    Private listWindows As List(Of WindowEnumerator.WindowEntry)
     Private selectionRect As Rectangle
 
-    Private windowSelected As WindowFinder.WindowInfo
+    Private windowSelected As WindowEnumerator.WindowEntry
     Private windowSelectPen As Pen
     Private windowPen As Pen
     Private background As Brush
@@ -29,7 +29,7 @@ Public Class frmSelectAWindow
 
     Public Declare Function BringWindowToTop Lib "user32" (ByVal hWnd As IntPtr) As IntPtr
 
-    Public Sub New(ByVal img As Image, ByVal windows As WindowFinder)
+    Public Sub New(ByVal img As Image, ByVal windows As WindowEnumerator)
         MyClass.New(img)
         wind = windows
         Cursor = Cursors.Default
@@ -46,7 +46,7 @@ Public Class frmSelectAWindow
     ''' The list is cleared only by Esc or right-click. Other cancels may leave windows in it, so
     ''' check DialogResult first.
     ''' </summary>
-    Public ReadOnly Property SelectedWindows() As List(Of WindowFinder.WindowInfo)
+    Public ReadOnly Property SelectedWindows() As List(Of WindowEnumerator.WindowEntry)
         Get
             Return listWindows
         End Get
@@ -134,21 +134,21 @@ Public Class frmSelectAWindow
             Dim screenRegion As New Region(screenRect)
             ' Picked windows and the hovered window are cut out of the dimming region, so only
             ' they show undimmed.
-            For Each window As WindowFinder.WindowInfo In listWindows
-                Dim rectClient As Rectangle = MyBase.RectangleToClient(window.Bounds)
+            For Each window As WindowEnumerator.WindowEntry In listWindows
+                Dim rectClient As Rectangle = MyBase.RectangleToClient(window.GetScreenRectangle())
                 screenRegion.Exclude(rectClient)
             Next
 
             If windowSelected IsNot Nothing Then
-                Dim rectClient As Rectangle = MyBase.RectangleToClient(windowSelected.Bounds)
+                Dim rectClient As Rectangle = MyBase.RectangleToClient(windowSelected.GetScreenRectangle())
                 screenRegion.Exclude(rectClient)
             End If
 
             e.Graphics.FillRegion(background, screenRegion)
             screenRegion.Dispose()
 
-            For Each window As WindowFinder.WindowInfo In listWindows
-                Dim rectClient As Rectangle = MyBase.RectangleToClient(window.Bounds)
+            For Each window As WindowEnumerator.WindowEntry In listWindows
+                Dim rectClient As Rectangle = MyBase.RectangleToClient(window.GetScreenRectangle())
                 ' The 4-px pen is centred on the outline, so inflating by 2 puts the inner edge of
                 ' the stroke on the window boundary instead of over its content.
                 rectClient.Inflate(2, 2)
@@ -157,7 +157,7 @@ Public Class frmSelectAWindow
 
             ' Drawn last, so the hover outline sits over picked outlines.
             If Not (windowSelected Is Nothing) Then
-                Dim rectClient As Rectangle = MyBase.RectangleToClient(windowSelected.Bounds)
+                Dim rectClient As Rectangle = MyBase.RectangleToClient(windowSelected.GetScreenRectangle())
                 rectClient.Inflate(2, 2)
                 e.Graphics.DrawRectangle(windowSelectPen, rectClient)
             End If
@@ -199,6 +199,60 @@ Public Class frmSelectAWindow
     End Sub
 
 
+    ''' <summary>
+    ''' Shows the screenshot over the whole virtual screen. Without a WindowEnumerator the form
+    ''' selects a rectangle.
+    ''' </summary>
+    Public Sub New(ByVal img As Image)
+        InitializeComponent()
+        screenshot = img
+        listWindows = New List(Of WindowEnumerator.WindowEntry)
+        windowPen = New Pen(Color.Red)
+        windowSelectPen = New Pen(Color.LimeGreen)
+        ' Translucent black darkens what is not picked.
+        background = New SolidBrush(Color.FromArgb(100, Color.Black))
+        ' At the virtual screen's corner, so that the screenshot lines up with the screen.
+        Bounds = New Rectangle(SystemInformation.VirtualScreen.Location, img.Size)
+        TopMost = True
+        Cursor = Cursors.Cross
+        SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer, True)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            BringWindowToTop(Handle)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Sizes the help box to its two texts with the fonts and margins OnPaint uses, and docks it
+    ''' at the top left.
+    ''' </summary>
+    Private Sub PrepareHelpText()
+        Dim bigBold As Font = New Font(Me.Font.Name, 12, FontStyle.Bold)
+        Dim smallReg As Font = New Font(Me.Font.Name, 12, FontStyle.Regular)
+        Dim helpSize As Size = TextRenderer.MeasureText(helpText, bigBold)
+        Dim beforeCursorSize As Size = TextRenderer.MeasureText(helpTextBeforeCursor, smallReg)
+        helpTextRectangle = New Rectangle(0, 0, Math.Max(helpSize.Width, beforeCursorSize.Width) + MARGIN_Renamed * 2 + 14, 18 + bigBold.Height + 2 + beforeCursorSize.Height + MARGIN_Renamed + 2)
+        helpTextAnchor = AnchorStyles.Top
+        bigBold.Dispose()
+        smallReg.Dispose()
+    End Sub
+
+    Protected Overrides Sub OnMouseMove(ByVal mea As MouseEventArgs)
+        If wind IsNot Nothing Then
+            ' The window under the mouse gets the hover outline.
+            windowSelected = wind.FindBestRectInList(PointToScreen(mea.Location))
+        End If
+
+        ' The help box moves to the opposite corner when the mouse comes over it.
+        Dim helpRect As Rectangle = helpTextRectangle
+        If helpTextAnchor = AnchorStyles.Bottom Then helpRect.Location = New Point(Me.Width - helpRect.Width, Me.Height - helpRect.Height)
+        If helpRect.Contains(mea.Location) Then
+            helpTextAnchor = If(helpTextAnchor = AnchorStyles.Bottom, AnchorStyles.Top, AnchorStyles.Bottom)
+        End If
+
+        Invalidate()
+        MyBase.OnMouseMove(mea)
+    End Sub
+
     Protected Overrides Sub OnMouseDown(ByVal mea As MouseEventArgs)
         If mea.Button = MouseButtons.Right Then
             listWindows.Clear()
@@ -215,8 +269,8 @@ Public Class frmSelectAWindow
 
     Protected Overrides Sub OnMouseUp(ByVal mea As MouseEventArgs)
         If wind IsNot Nothing Then
-            ' WindowAt takes screen coordinates.
-            Dim window As WindowFinder.WindowInfo = wind.WindowAt(PointToScreen(mea.Location))
+            ' FindBestRectInList takes screen coordinates.
+            Dim window As WindowEnumerator.WindowEntry = wind.FindBestRectInList(PointToScreen(mea.Location))
             If window IsNot Nothing Then
                 ' Clicking an already picked window removes it only while Ctrl is held. Without
                 ' Ctrl it stays picked and the selection finishes.
