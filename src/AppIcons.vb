@@ -233,9 +233,17 @@ Public Module AppIcons
             Case ImageOutputModeType.SaveDirect
                 shot.Save(GetSaveDirectFileName(DateTime.Now), GetImageFormat(My.Settings.ImageOutputSaveImageFormat))
                 shot.Dispose()
+            Case ImageOutputModeType.Email
+                ' As the editor's E-mail button does.
+                Dim filePath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), ResourceStringReader.LookupString(517481752))
+                shot.Save(filePath, Imaging.ImageFormat.Png)
+                shot.Dispose()
+                ShareService.SendEmail(filePath, String.Empty)
+                IO.File.Delete(filePath)
             Case Else
-                ' TODO: ImageEditor (ImageEditorForm, ended by its own Save or Cancel) and Email
-                ' (ShareService.SendEmail, as the editor's E-mail button) are joined with the editor.
+                ' The editor takes the image over; its own Save or Cancel ends it.
+                Dim editor As New ImageEditorForm(shot)
+                editor.Show()
         End Select
     End Sub
 

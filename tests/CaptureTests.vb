@@ -43,19 +43,10 @@ Public Class CaptureTests
     End Function
 
     ''' <summary>
-    ''' While Capture shows the picker modally, a timer does to it what the user would.
+    ''' While Capture shows the picker modally, the driver does to it what the user would.
     ''' </summary>
-    Private Shared Sub CaptureWithPicker(ByVal userAction As Action(Of Form))
-        Using timer As New Timer()
-            timer.Interval = 100
-            AddHandler timer.Tick, Sub()
-                                       Dim picker As Form = Application.OpenForms.OfType(Of RegionSelectForm)().FirstOrDefault()
-                                       If picker IsNot Nothing AndAlso picker.Visible Then
-                                           timer.Stop()
-                                           userAction(picker)
-                                       End If
-                                   End Sub
-            timer.Start()
+    Private Shared Sub CaptureWithPicker(ByVal userAction As Action(Of RegionSelectForm))
+        Using driver As New ModalDriver(Of RegionSelectForm)(userAction)
             AppIcons.Capture()
         End Using
     End Sub
@@ -162,6 +153,29 @@ Public Class CaptureTests
             Assert.Equal(MarkerColor.ToArgb(), saved.GetPixel(0, 0).ToArgb())
             Assert.Equal(MarkerColor.ToArgb(), saved.GetPixel(49, 39).ToArgb())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub CapturesReachTheMailProgramAndTheEditor()
+        AppIcons.CurrentCaptureMode = AppIcons.SelectionModeType.FullScreen
+        AppIcons.IncludeCursor = False
+        AppIcons.SetOutputMode(AppIcons.ImageOutputModeType.Email)
+        Directory.CreateDirectory(MailClient.MailApplication.Folder)
+        Dim before() As String = Directory.GetDirectories(MailClient.MailApplication.Folder)
+        AppIcons.Capture()
+        Dim kept As String = Directory.GetDirectories(MailClient.MailApplication.Folder).Except(before).Single()
+        Using image As Image = Image.FromFile(Directory.GetFiles(kept).Single(Function(f) Not f.EndsWith("Body.txt")))
+            Assert.Equal(SystemInformation.VirtualScreen.Size, image.Size)
+        End Using
+
+        AppIcons.SetOutputMode(AppIcons.ImageOutputModeType.ImageEditor)
+        Using watcher As New MessageBoxWatcher()
+            AppIcons.Capture()
+            Application.DoEvents()
+        End Using
+        Dim editor As ImageEditorForm = Application.OpenForms.OfType(Of ImageEditorForm)().Last()
+        Assert.Equal(SystemInformation.VirtualScreen.Size, editor.ImageEditControl1.ImageSize)
+        editor.Close()
     End Sub
 
     <Fact>
