@@ -28,7 +28,34 @@ Public NotInheritable Class ZoomControl
             ToolStripComboBox1.Items.Add(i)
         Next
     End Sub
+
+    ''' <summary>
+    ''' Makes the control the zoom tool's pop-up for editor: the box holds the editor's zoom in
+    ''' percent, and each change of it zooms the editor. The anti-alias and drop shadow boxes take
+    ''' no part in zooming and are hidden.
+    ''' </summary>
+    Public Sub New(ByVal editor As ImageEditor)
+        Me.New()
+        Me.Label1.Text = "Zoom (%):"
+        Me.CheckBoxAntiAlias.Visible = False
+        Me.CheckBoxDropShadow.Visible = False
+        Me.ClientSize = New Size(Me.ClientSize.Width, Me.ToolStrip1.Bottom + 2)
+        ' The editor is kept only once the starting value is in the box, so opening the pop-up
+        ' does not change the zoom.
+        Me.SetZoomValue(CInt(Math.Round(editor.Zoom * 100.0R)))
+        Me.m_Editor = editor
+    End Sub
 #End Region
+
+    ''' <summary>
+    ''' The editor whose zoom the box sets; Nothing when the box carries a pen size.
+    ''' </summary>
+    Private m_Editor As ImageEditor
+
+    Private Sub ToolStripComboBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.TextChanged
+        If Me.m_Editor Is Nothing Then Return
+        Me.m_Editor.Zoom = GetZoomValue() / 100.0R
+    End Sub
 
     Public Function GetZoomComboBoxes() As ComboBox()
         Dim result() As ComboBox = {Me.ToolStripComboBox1.ComboBox}
