@@ -298,7 +298,7 @@ Partial Public NotInheritable Class ImageEditorForm
             Return
         End If
         bShowing = True
-        Dim popup As New ZoomPopup(Me.ImageEditControl1)
+        Dim popup As New ZoomControl(Me.ImageEditControl1)
         popup.BackColor = Me.BackColor
         Dim x As Integer = Me.ToolStripButtonToolZoom.Bounds.X
         Dim ptPopup As New Point(x, Me.ToolStripButtonToolZoom.Bounds.Bottom)
@@ -307,7 +307,7 @@ Partial Public NotInheritable Class ImageEditorForm
         ' coordinates.
         Dim rgnPopup As New Region(New Rectangle(ptPopup, popup.Size))
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolZoom.Bounds))
-        PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetComboBoxes())
+        PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetZoomComboBoxes())
         bShowing = False
 
     End Sub
@@ -333,24 +333,24 @@ Partial Public NotInheritable Class ImageEditorForm
             Return
         End If
         bShowing = True
-        Dim popup As New ShadowAntiAliasPopup()
+        Dim popup As New ZoomControl()
         popup.BackColor = Me.BackColor
-        popup.SetSize(Me.ImageEditControl1.BorderWidth)
+        popup.SetZoomValue(Me.ImageEditControl1.BorderWidth)
         popup.SetAntiAlias(Me.ImageEditControl1.AntiAlias)
-        popup.SetDropShadow(Me.ImageEditControl1.DropShadow)
+        popup.SetDropShadowChecked(Me.ImageEditControl1.DropShadow)
         Dim x As Integer = Me.ToolStripButtonToolDraw.Bounds.X
         Dim ptPopup As New Point(x, Me.ToolStripButtonToolDraw.Bounds.Bottom)
         ptPopup = Me.ToolStrip2.PointToScreen(ptPopup)
         Dim rgnPopup As New Region(New Rectangle(ptPopup, popup.Size))
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolDraw.Bounds))
-        PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetComboBoxes())
+        PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetZoomComboBoxes())
         ' The settings are read back only after ShowPopup returns. Anti-alias and drop shadow are
         ' stored in the settings, but the pen size is not.
-        Me.ImageEditControl1.BorderWidth = popup.GetSize()
-        Me.ImageEditControl1.AntiAlias = popup.GetAntiAlias()
-        Me.ImageEditControl1.DropShadow = popup.GetDropShadow()
-        My.Settings.ImageEditAntiAlias = popup.GetAntiAlias()
-        My.Settings.ImageEditDropShadow = popup.GetDropShadow()
+        Me.ImageEditControl1.BorderWidth = popup.GetZoomValue()
+        Me.ImageEditControl1.AntiAlias = popup.IsAntiAliasChecked()
+        Me.ImageEditControl1.DropShadow = popup.IsDropShadowChecked()
+        My.Settings.ImageEditAntiAlias = popup.IsAntiAliasChecked()
+        My.Settings.ImageEditDropShadow = popup.IsDropShadowChecked()
         bShowing = False
 
     End Sub
@@ -434,17 +434,17 @@ Partial Public NotInheritable Class ImageEditorForm
             Return
         End If
         bShowing = True
-        Dim popup As New ErasePopup()
+        Dim popup As New ZoomControl()
         popup.BackColor = Me.BackColor
-        popup.SetSize(Me.ImageEditControl1.BorderWidth)
+        popup.SetZoomValue(Me.ImageEditControl1.BorderWidth)
         Dim x As Integer = Me.ToolStripButtonToolErase.Bounds.X
         Dim ptPopup As New Point(x, Me.ToolStripButtonToolErase.Bounds.Bottom)
         ptPopup = Me.ToolStrip2.PointToScreen(ptPopup)
         Dim rgnPopup As New Region(New Rectangle(ptPopup, popup.Size))
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolErase.Bounds))
-        PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetComboBoxes())
+        PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetZoomComboBoxes())
         ' The erase popup changes only the pen size, and nothing is stored in the settings.
-        Me.ImageEditControl1.BorderWidth = popup.GetSize()
+        Me.ImageEditControl1.BorderWidth = popup.GetZoomValue()
         bShowing = False
 
     End Sub
