@@ -51,6 +51,19 @@ Friend Module EditorDriver
         Next
     End Sub
 
+    ''' <summary>
+    ''' Draws a red filled rectangle with a black outline and leaves the select tool chosen.
+    ''' </summary>
+    Public Sub DrawRedBox(ByVal editor As ImageEditor, ByVal fromPoint As Point, ByVal toPoint As Point)
+        editor.Antialias = False
+        editor.ColorPrimary = Color.Black
+        editor.ColorSecondary = Color.Red
+        editor.ToolMode = ImageEditor.EditorTool.Shape
+        editor.ShapeType = ImageEditor.ShapeKind.FilledRectangle
+        Drag(editor, fromPoint, toPoint)
+        editor.ToolMode = ImageEditor.EditorTool.Select
+    End Sub
+
     Public Function PixelAt(ByVal editor As ImageEditor, ByVal x As Integer, ByVal y As Integer) As Color
         Using image As Bitmap = DirectCast(editor.CanvasImage, Bitmap)
             Return image.GetPixel(x, y)

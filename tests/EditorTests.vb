@@ -142,12 +142,7 @@ Public Class EditorTests
     Public Sub SelectionMovesAndResizesByItsBodyAndGrips()
         Dim form As ImageEditorForm = OpenEditor(100, 80, Color.White)
         Dim editor As ImageEditor = form.ImageEditControl1
-        editor.Antialias = False
-        editor.ColorSecondary = Color.Red
-        editor.ToolMode = ImageEditor.EditorTool.Shape
-        editor.ShapeType = ImageEditor.ShapeKind.FilledRectangle
-        Drag(editor, New Point(10, 10), New Point(30, 30))
-        editor.ToolMode = ImageEditor.EditorTool.Select
+        DrawRedBox(editor, New Point(10, 10), New Point(30, 30))
 
         Drag(editor, New Point(10, 10), New Point(30, 30))
         Assert.Equal(New Rectangle(10, 10, 20, 20), editor.SelectionRegion)
@@ -196,15 +191,10 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub EditMenuCopiesCutsPastesDeletesAndUndoes()
+    Public Sub EditMenuCopiesCutsDeletesAndUndoes()
         Dim form As ImageEditorForm = OpenEditor(100, 80, Color.White)
         Dim editor As ImageEditor = form.ImageEditControl1
-        editor.Antialias = False
-        editor.ColorSecondary = Color.Red
-        editor.ToolMode = ImageEditor.EditorTool.Shape
-        editor.ShapeType = ImageEditor.ShapeKind.FilledRectangle
-        Drag(editor, New Point(0, 0), New Point(20, 20))
-        editor.ToolMode = ImageEditor.EditorTool.Select
+        DrawRedBox(editor, New Point(0, 0), New Point(20, 20))
 
         form.MenuItemEdit.ShowDropDown()
         Assert.False(form.MenuItemEditCopy.Enabled)
