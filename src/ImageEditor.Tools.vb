@@ -135,9 +135,6 @@ Partial Public NotInheritable Class ImageEditor
         ' A second button cancels the operation in progress.
         If IsMultipleButtonsDown(e) Then
             EndStroke()
-            m_DragBounds = Rectangle.Empty
-            m_NearHit = HitArea.None
-            Invalidate()
             Return
         End If
         If e.Button <> MouseButtons.Left Then Return
