@@ -163,42 +163,10 @@ Partial Public NotInheritable Class RegionSelectForm
     End Sub
 
     ''' <summary>
-    ''' Draws a rounded frame band with a gradient, with outer corners of 25 px diameter and inner
-    ''' corners of 15 px. fillInner fills the inside for text; without it the inside stays seen.
+    ''' Draws the rounded frame band of the tooltip and the magnifier, as the window picker does.
     ''' </summary>
     Private Sub DrawOptionsToolBar(ByVal gr As Graphics, ByVal rect As Rectangle, ByVal fillInner As Boolean)
-        gr.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
-        Dim brush As New SolidBrush(Color.FromArgb(240, 248, 255))
-        Dim pen As New Pen(Color.FromArgb(98, 98, 128), 4)
-        Dim brush2 As New System.Drawing.Drawing2D.LinearGradientBrush(rect, Color.FromArgb(110, 110, 139), Color.FromArgb(126, 126, 155), System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
-        rect.Inflate(-2, -2)
-        Dim outerPath As New System.Drawing.Drawing2D.GraphicsPath()
-        outerPath.AddArc(rect.Left, rect.Bottom - 25, 25, 25, 90.0F, 90.0F)
-        outerPath.AddArc(rect.Left, rect.Top, 25, 25, 180.0F, 90.0F)
-        outerPath.AddArc(rect.Right - 25, rect.Top, 25, 25, 270.0F, 90.0F)
-        outerPath.AddArc(rect.Right - 25, rect.Bottom - 25, 25, 25, 0, 90.0F)
-        outerPath.CloseFigure()
-        rect.Inflate(-8, -8)
-        Dim innerPath As New System.Drawing.Drawing2D.GraphicsPath()
-        innerPath.AddArc(rect.Left, rect.Bottom - 15, 15, 15, 90.0F, 90.0F)
-        innerPath.AddArc(rect.Left, rect.Top, 15, 15, 180.0F, 90.0F)
-        innerPath.AddArc(rect.Right - 15, rect.Top, 15, 15, 270.0F, 90.0F)
-        innerPath.AddArc(rect.Right - 15, rect.Bottom - 15, 15, 15, 0, 90.0F)
-        innerPath.CloseFigure()
-
-        Dim frameRegion As New Region(outerPath)
-        frameRegion.Exclude(innerPath)
-        If fillInner Then gr.FillPath(brush, innerPath)
-        gr.FillRegion(brush2, frameRegion)
-        gr.DrawPath(pen, outerPath)
-        gr.DrawPath(pen, innerPath)
-
-        frameRegion.Dispose()
-        outerPath.Dispose()
-        innerPath.Dispose()
-        brush.Dispose()
-        pen.Dispose()
-        brush2.Dispose()
+        frmSelectAWindow.DrawPartialRoundedRectangle(gr, rect, fillInner)
     End Sub
 
 #Region " Paint Handler - Draws Toolstrip and ToolTip "

@@ -365,7 +365,7 @@ Public Class frmSelectAWindow
     ''' Draws a rounded frame band with a gradient, with outer corners of 25 px diameter and inner
     ''' corners of DEFAULTCROSSWIDTH diameter. It leaves g anti-aliased.
     ''' </summary>
-    Public Sub DrawPartialRoundedRectangle(ByVal g As Graphics, ByVal rect As Rectangle, ByVal fillInner As Boolean)
+    Public Shared Sub DrawPartialRoundedRectangle(ByVal g As Graphics, ByVal rect As Rectangle, ByVal fillInner As Boolean)
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         Dim brush As Brush = New SolidBrush(Color.FromArgb(240, 248, 255))
         Dim pen As Pen = New Pen(Color.FromArgb(98, 98, 128), 4)

@@ -1,18 +1,10 @@
 Imports System.IO
-Imports System.Reflection
 Imports TelsaRen.PrintScreen
 
 Public Class CaptureTests
 
     Private Shared ReadOnly MarkerColor As Color = Color.FromArgb(255, 0, 128)
     Private Shared ReadOnly MarkerBounds As New Rectangle(200, 150, 100, 80)
-
-    ''' <summary>
-    ''' Calls one of the picker's protected handlers, as Windows Forms does on input.
-    ''' </summary>
-    Private Shared Sub Raise(ByVal picker As Form, ByVal handler As String, ByVal e As EventArgs)
-        picker.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(picker, New Object() {e})
-    End Sub
 
     Private Shared Sub Drag(ByVal picker As Form, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
         Raise(picker, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x1, y1, 0))

@@ -21,7 +21,10 @@ Friend Module EditorDriver
         Return form
     End Function
 
-    Private Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+    ''' <summary>
+    ''' Calls one of a control's protected event methods, as Windows Forms does on input.
+    ''' </summary>
+    Public Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {e})
     End Sub
 
