@@ -275,7 +275,7 @@ Public Module AppIcons
     ''' The path in ImageOutputSaveDirectory named by ImageOutputSaveFilename, its tokens replaced:
     ''' %yyyy% or %YYYY% the year, %MM% the month, %dd% or %DD% the day, %HH% %mm% %ss% the time,
     ''' %sss% the milliseconds, %appDir% the program's folder, and %NUM% the first number from 1
-    ''' up that names no existing file.
+    ''' up that names no existing file. The name carries the extension of ImageOutputSaveImageFormat.
     ''' </summary>
     Friend Function GetSaveDirectFileName(ByVal time As DateTime) As String
         Dim fileName As String = My.Settings.ImageOutputSaveFilename _
@@ -283,6 +283,7 @@ Public Module AppIcons
             .Replace("%MM%", time.ToString("MM")).Replace("%dd%", time.ToString("dd")).Replace("%DD%", time.ToString("dd")) _
             .Replace("%HH%", time.ToString("HH")).Replace("%mm%", time.ToString("mm")).Replace("%ss%", time.ToString("ss")) _
             .Replace("%sss%", time.ToString("fff")).Replace("%appDir%", Application.StartupPath)
+        fileName = IO.Path.ChangeExtension(fileName, My.Settings.ImageOutputSaveImageFormat)
         Dim filePath As String = IO.Path.Combine(My.Settings.ImageOutputSaveDirectory, fileName)
         If filePath.Contains("%NUM%") Then
             Dim num As Integer = 1

@@ -608,7 +608,9 @@ Partial Public NotInheritable Class ImageEditor
         ' update the image
         m_Image = _undobuffer.Undo(m_Image)
 
+        CenterImage()
         Invalidate()
+        RaiseEvent ImageSizeChanged(Me, Nothing)
     End Sub
 
     Public ReadOnly Property CanRedo() As Boolean
@@ -630,7 +632,9 @@ Partial Public NotInheritable Class ImageEditor
         ' update the image
         m_Image = _undobuffer.Redo(m_Image)
 
+        CenterImage()
         Invalidate()
+        RaiseEvent ImageSizeChanged(Me, Nothing)
     End Sub
 
     Public Sub ConvertToGrayscale()
@@ -727,6 +731,7 @@ Partial Public NotInheritable Class ImageEditor
         m_SelectionBounds = Rectangle.Empty
         CenterImage()
         Invalidate()
+        RaiseEvent ImageSizeChanged(Me, Nothing)
     End Sub
 
     Public Sub Rotate180()
@@ -754,6 +759,7 @@ Partial Public NotInheritable Class ImageEditor
         m_SelectionBounds = Rectangle.Empty
         CenterImage()
         Invalidate()
+        RaiseEvent ImageSizeChanged(Me, Nothing)
     End Sub
 
     ' zoom to current selection

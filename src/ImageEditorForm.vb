@@ -308,6 +308,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Dim rgnPopup As New Region(New Rectangle(ptPopup, popup.Size))
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolZoom.Bounds))
         PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetZoomComboBoxes())
+        popup.Dispose()
         bShowing = False
 
     End Sub
@@ -351,6 +352,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Me.ImageEditControl1.DropShadow = popup.IsDropShadowChecked()
         My.Settings.ImageEditAntiAlias = popup.IsAntiAliasChecked()
         My.Settings.ImageEditDropShadow = popup.IsDropShadowChecked()
+        popup.Dispose()
         bShowing = False
 
     End Sub
@@ -401,6 +403,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Me.ImageEditControl1.DropShadow = popup.IsDropShadowChecked()
         My.Settings.ImageEditDropShadow = popup.IsDropShadowChecked()
         My.Settings.ImageEditAntiAlias = popup.IsAntiAliasChecked()
+        popup.Dispose()
         bShowing = False
 
     End Sub
@@ -437,6 +440,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Dim popup As New ZoomControl()
         popup.BackColor = Me.BackColor
         popup.SetZoomValue(Me.ImageEditControl1.BorderWidth)
+        popup.HideCheckBoxes()
         Dim x As Integer = Me.ToolStripButtonToolErase.Bounds.X
         Dim ptPopup As New Point(x, Me.ToolStripButtonToolErase.Bounds.Bottom)
         ptPopup = Me.ToolStrip2.PointToScreen(ptPopup)
@@ -445,6 +449,7 @@ Partial Public NotInheritable Class ImageEditorForm
         PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetZoomComboBoxes())
         ' The erase popup changes only the pen size, and nothing is stored in the settings.
         Me.ImageEditControl1.BorderWidth = popup.GetZoomValue()
+        popup.Dispose()
         bShowing = False
 
     End Sub
@@ -478,6 +483,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Dim rgnPopup As New Region(New Rectangle(ptPopup, popup.Size))
         rgnPopup.Union(Me.ToolStrip2.RectangleToScreen(Me.ToolStripButtonToolText.Bounds))
         PopupHost.ShowPopup(ptPopup, popup, rgnPopup, popup.GetFontComboBoxes())
+        popup.Dispose()
         bShowing = False
 
     End Sub
@@ -521,6 +527,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Me.ImageEditControl1.DropShadow = popup.GetDropShadow()
         My.Settings.ImageEditAntiAlias = popup.GetAntiAlias()
         My.Settings.ImageEditDropShadow = popup.GetDropShadow()
+        popup.Dispose()
         bShowing = False
 
     End Sub
@@ -950,8 +957,8 @@ Partial Public NotInheritable Class ImageEditorForm
 
         Me.MenuItemViewPixelGrid.Checked = Me.ImageEditControl1.ShowPixelGrid
 
-        Me.MenuItemViewZoomIn.Enabled = Me.ImageEditControl1.Zoom > 0.1R
-        Me.MenuItemViewZoomOut.Enabled = Me.ImageEditControl1.Zoom < 10.0R
+        Me.MenuItemViewZoomIn.Enabled = Me.ImageEditControl1.Zoom < 10.0R
+        Me.MenuItemViewZoomOut.Enabled = Me.ImageEditControl1.Zoom > 0.1R
 
         Dim rectImage As Rectangle = Me.ImageEditControl1.SelectionRegion
 

@@ -20,8 +20,9 @@ Public Class OptionsDialog
             Me.ComboBoxCaptureKey.Items.Add([Char].ConvertFromUtf32(i))
         Next
 
-        For i As Integer = 0 To filenameHelpFormats.Length - 1
-            ComboBoxDestinationImageFormat.Items.Add(filenameHelpFormats(i))
+        ' The formats in the order of the Select in Load and OK.
+        For Each format As String In New String() {"bmp", "png", "tiff", "gif", "jpg", "wmf", "emf", "ico"}
+            ComboBoxDestinationImageFormat.Items.Add(format)
         Next
         ComboBoxDestinationImageFormat.SelectedIndex = 5
 

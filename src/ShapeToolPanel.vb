@@ -100,7 +100,7 @@ Public NotInheritable Class ShapeToolPanel
     End Sub
 
     Private Sub SizeComboBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SizeComboBox.KeyPress
-        e.Handled = Not (Not System.Text.RegularExpressions.Regex.IsMatch(CStr(e.KeyChar), "[-+]?\d*,?\d*") OrElse Char.IsControl(e.KeyChar))
+        e.Handled = Not (System.Text.RegularExpressions.Regex.IsMatch(CStr(e.KeyChar), "^\d$") OrElse Char.IsControl(e.KeyChar))
 
         'Falls Enter gedrückt wurde, Drop down schließen
         If CStr(e.KeyChar) = vbCr Then

@@ -37,9 +37,7 @@ Public NotInheritable Class ZoomControl
     Public Sub New(ByVal editor As ImageEditor)
         Me.New()
         Me.Label1.Text = "Zoom (%):"
-        Me.CheckBoxAntiAlias.Visible = False
-        Me.CheckBoxDropShadow.Visible = False
-        Me.ClientSize = New Size(Me.ClientSize.Width, Me.ToolStrip1.Bottom + 2)
+        Me.HideCheckBoxes()
         ' The editor is kept only once the starting value is in the box, so opening the pop-up
         ' does not change the zoom.
         Me.SetZoomValue(CInt(Math.Round(editor.Zoom * 100.0R)))
@@ -51,6 +49,15 @@ Public NotInheritable Class ZoomControl
     ''' The editor whose zoom the box sets; Nothing when the box carries a pen size.
     ''' </summary>
     Private m_Editor As ImageEditor
+
+    ''' <summary>
+    ''' Hides the anti-alias and drop shadow boxes, for a tool that reads neither.
+    ''' </summary>
+    Public Sub HideCheckBoxes()
+        Me.CheckBoxAntiAlias.Visible = False
+        Me.CheckBoxDropShadow.Visible = False
+        Me.ClientSize = New Size(Me.ClientSize.Width, Me.ToolStrip1.Bottom + 2)
+    End Sub
 
     Private Sub ToolStripComboBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.TextChanged
         If Me.m_Editor Is Nothing Then Return

@@ -132,15 +132,16 @@ Public Class CaptureTests
         AppIcons.SetOutputMode(AppIcons.ImageOutputModeType.SaveDirect)
         PrintScreen.My.Settings.ImageOutputSaveDirectory = folder
         PrintScreen.My.Settings.ImageOutputSaveFilename = "shot %NUM%.png"
-        PrintScreen.My.Settings.ImageOutputSaveImageFormat = "png"
-        File.WriteAllText(Path.Combine(folder, "shot 1.png"), "")
+        PrintScreen.My.Settings.ImageOutputSaveImageFormat = "bmp"
+        File.WriteAllText(Path.Combine(folder, "shot 1.bmp"), "")
+        File.WriteAllText(Path.Combine(folder, "shot 2.png"), "")
 
         CaptureWithPicker(Sub(picker) Raise(picker, "OnKeyUp", New KeyEventArgs(Keys.Escape)))
-        Assert.Single(Directory.GetFiles(folder))
+        Assert.Equal(2, Directory.GetFiles(folder).Length)
 
         CaptureWithPicker(Sub(picker) Drag(picker, 260, 200, 210, 160))
         marker.Close()
-        Using saved As New Bitmap(Path.Combine(folder, "shot 2.png"))
+        Using saved As New Bitmap(Path.Combine(folder, "shot 2.bmp"))
             Assert.Equal(New Size(50, 40), saved.Size)
             Assert.Equal(MarkerColor.ToArgb(), saved.GetPixel(0, 0).ToArgb())
             Assert.Equal(MarkerColor.ToArgb(), saved.GetPixel(49, 39).ToArgb())
@@ -174,12 +175,13 @@ Public Class CaptureTests
     Public Sub FileNameTokensAreReplaced()
         Dim folder As String = NewFolder()
         PrintScreen.My.Settings.ImageOutputSaveDirectory = folder
+        PrintScreen.My.Settings.ImageOutputSaveImageFormat = "png"
         Dim time As New DateTime(2024, 3, 5, 7, 8, 9, 45)
         PrintScreen.My.Settings.ImageOutputSaveFilename = "%yyyy%_%YYYY%_%MM%_%dd%_%DD%_%HH%_%mm%_%ss%_%sss%.png"
         Assert.Equal(Path.Combine(folder, "2024_2024_03_05_05_07_08_09_045.png"), AppIcons.GetSaveDirectFileName(time))
 
         PrintScreen.My.Settings.ImageOutputSaveFilename = "%appDir%"
-        Assert.Equal(Application.StartupPath, AppIcons.GetSaveDirectFileName(time))
+        Assert.Equal(Application.StartupPath & ".png", AppIcons.GetSaveDirectFileName(time))
 
         PrintScreen.My.Settings.ImageOutputSaveFilename = "%YYYY%-%MM%-%DD% %NUM%.png"
         Assert.Equal(Path.Combine(folder, "2024-03-05 1.png"), AppIcons.GetSaveDirectFileName(time))

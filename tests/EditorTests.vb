@@ -235,6 +235,7 @@ Public Class EditorTests
 
         form.MenuItemImageRotate90.PerformClick()
         Assert.Equal(New Size(80, 100), editor.ImageSize)
+        Assert.Equal("80, 100", form.ToolStripStatusLabelImageSize.Text)
         AssertColor(Color.Red, PixelAt(editor, 79, 0))
         form.MenuItemImageRotate180.PerformClick()
         AssertColor(Color.Red, PixelAt(editor, 0, 99))
@@ -257,6 +258,9 @@ Public Class EditorTests
         form.MenuItemImageCropToSelection.PerformClick()
         Assert.Equal(New Size(30, 20), editor.ImageSize)
         Assert.Equal("30, 20", form.ToolStripStatusLabelImageSize.Text)
+        form.MenuItemEditUndo.PerformClick()
+        Assert.Equal("100, 80", form.ToolStripStatusLabelImageSize.Text)
+        Assert.True(editor.AutoScrollMinSize.Width > 100)
         form.Close()
     End Sub
 
@@ -281,6 +285,14 @@ Public Class EditorTests
         form.MenuItemView.HideDropDown()
         form.MenuItemViewZoomToSelection.PerformClick()
         Assert.Equal(2.0R, editor.Zoom)
+
+        For Each limit As Double In {10.0R, 0.1R}
+            editor.Zoom = limit
+            form.MenuItemView.ShowDropDown()
+            Assert.Equal(limit < 1.0R, form.MenuItemViewZoomIn.Enabled)
+            Assert.Equal(limit > 1.0R, form.MenuItemViewZoomOut.Enabled)
+            form.MenuItemView.HideDropDown()
+        Next
 
         Dim grid As Boolean = editor.ShowPixelGrid
         form.MenuItemViewPixelGrid.PerformClick()

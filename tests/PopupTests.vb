@@ -102,6 +102,14 @@ Public Class PopupTests
         Assert.Equal(4, popup.GetSize())
         Assert.True(popup.GetAntiAlias())
         Assert.False(popup.GetDropShadow())
+
+        ' Digits go into the size box; other printable characters stay out.
+        Dim digit As New KeyPressEventArgs("7"c)
+        Dim letter As New KeyPressEventArgs("x"c)
+        Raise(popup.SizeComboBox.ComboBox, "OnKeyPress", digit)
+        Raise(popup.SizeComboBox.ComboBox, "OnKeyPress", letter)
+        Assert.False(digit.Handled)
+        Assert.True(letter.Handled)
     End Sub
 
     <Fact>

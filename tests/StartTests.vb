@@ -65,7 +65,7 @@ Public Class StartTests
             Assert.True(dlg.CheckBoxCaptureKeyCtrl.Checked AndAlso dlg.CheckBoxCaptureKeyShift.Checked)
             Assert.False(dlg.CheckBoxCaptureKeyAlt.Checked)
             Assert.True(dlg.RadioButtonDestinationClipboard.Checked)
-            Assert.Equal(4, dlg.ComboBoxDestinationImageFormat.SelectedIndex)
+            Assert.Equal("jpg", dlg.ComboBoxDestinationImageFormat.Text)
             Assert.False(dlg.TextBoxDestinationDirectory.Enabled)
 
             ChooseOptions("F7", False, True, False, dlg.RadioButtonDestinationSaveDirect, 0, dlg)
@@ -92,7 +92,7 @@ Public Class StartTests
         PrintScreen.My.Settings.Reset()
         Dim dlg As New OptionsDialog()
         dlg.Show()
-        Assert.Equal(1, dlg.ComboBoxDestinationImageFormat.SelectedIndex)
+        Assert.Equal("png", dlg.ComboBoxDestinationImageFormat.Text)
         dlg.ButtonOk.PerformClick()
         dlg.Close()
         Assert.Equal("png", PrintScreen.My.Settings.ImageOutputSaveImageFormat)
