@@ -113,9 +113,9 @@ Public Module AppIcons
     End Sub
 
     Private Sub MenuOptions_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Using dlg As New OptionsDialog()
-            dlg.ShowDialog()
-        End Using
+        Dim dlg As New OptionsDialog()
+        dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     Private Sub MenuExit_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -141,29 +141,29 @@ Public Module AppIcons
                     shot = CopyScreen(WindowEnumerator.GetForegroundWindowRectangle())
                 Case SelectionModeType.Region
                     screenImage = CopyScreen(screen)
-                    Using picker As New RegionSelectForm(screenImage, Nothing)
-                        If picker.ShowDialog() = DialogResult.OK Then
-                            shot = CutOut(screenImage, {picker.SelectionRectangle})
-                        End If
-                    End Using
+                    Dim picker As New RegionSelectForm(screenImage, Nothing)
+                    If picker.ShowDialog() = DialogResult.OK Then
+                        shot = CutOut(screenImage, {picker.SelectionRectangle})
+                    End If
+                    picker.Dispose()
                     screenImage.Dispose()
                 Case SelectionModeType.Window
                     ' The windows are listed before the picker covers them.
                     Dim windows As New WindowEnumerator()
                     screenImage = CopyScreen(screen)
-                    Using picker As New frmSelectAWindow(screenImage, windows)
-                        If picker.ShowDialog() = DialogResult.OK Then
-                            ' Window bounds are screen coordinates; the image starts at the
-                            ' virtual screen's corner.
-                            Dim parts As New List(Of Rectangle)
-                            For Each window As WindowEnumerator.WindowEntry In picker.SelectedWindows
-                                Dim part As Rectangle = window.GetScreenRectangle()
-                                part.Offset(-screen.X, -screen.Y)
-                                parts.Add(part)
-                            Next
-                            shot = CutOut(screenImage, parts)
-                        End If
-                    End Using
+                    Dim picker As New frmSelectAWindow(screenImage, windows)
+                    If picker.ShowDialog() = DialogResult.OK Then
+                        ' Window bounds are screen coordinates; the image starts at the
+                        ' virtual screen's corner.
+                        Dim parts As New List(Of Rectangle)
+                        For Each window As WindowEnumerator.WindowEntry In picker.SelectedWindows
+                            Dim part As Rectangle = window.GetScreenRectangle()
+                            part.Offset(-screen.X, -screen.Y)
+                            parts.Add(part)
+                        Next
+                        shot = CutOut(screenImage, parts)
+                    End If
+                    picker.Dispose()
                     screenImage.Dispose()
             End Select
 
@@ -179,13 +179,16 @@ Public Module AppIcons
     ''' </summary>
     Private Function CopyScreen(ByVal bounds As Rectangle) As Image
         Dim shot As New Bitmap(bounds.Width, bounds.Height)
-        Using g As Graphics = Graphics.FromImage(shot)
-            g.CopyFromScreen(bounds.Location, Point.Empty, bounds.Size)
-            If IncludeCursor Then
-                Dim pointer As Cursor = If(Cursor.Current, Cursors.Default)
-                pointer.Draw(g, New Rectangle(Cursor.Position.X - bounds.X - pointer.HotSpot.X, Cursor.Position.Y - bounds.Y - pointer.HotSpot.Y, SystemInformation.CursorSize.Width, SystemInformation.CursorSize.Height))
+        Dim g As Graphics = Graphics.FromImage(shot)
+        g.CopyFromScreen(bounds.Location, Point.Empty, bounds.Size)
+        If IncludeCursor Then
+            Dim pointer As Cursor = Cursor.Current
+            If pointer Is Nothing Then
+                pointer = Cursors.Default
             End If
-        End Using
+            pointer.Draw(g, New Rectangle(Cursor.Position.X - bounds.X - pointer.HotSpot.X, Cursor.Position.Y - bounds.Y - pointer.HotSpot.Y, SystemInformation.CursorSize.Width, SystemInformation.CursorSize.Height))
+        End If
+        g.Dispose()
         Return shot
     End Function
 
@@ -199,11 +202,11 @@ Public Module AppIcons
             bounds = Rectangle.Union(bounds, part)
         Next
         Dim shot As New Bitmap(bounds.Width, bounds.Height)
-        Using g As Graphics = Graphics.FromImage(shot)
-            For Each part As Rectangle In parts
-                g.DrawImage(source, New Rectangle(part.X - bounds.X, part.Y - bounds.Y, part.Width, part.Height), part, GraphicsUnit.Pixel)
-            Next
-        End Using
+        Dim g As Graphics = Graphics.FromImage(shot)
+        For Each part As Rectangle In parts
+            g.DrawImage(source, New Rectangle(part.X - bounds.X, part.Y - bounds.Y, part.Width, part.Height), part, GraphicsUnit.Pixel)
+        Next
+        g.Dispose()
         Return shot
     End Function
 
@@ -216,19 +219,23 @@ Public Module AppIcons
                 Clipboard.SetImage(shot)
             Case ImageOutputModeType.Printer
                 ' As the editor's Print button does.
-                Using doc As New ImagePrintDocument(shot), dlg As New PrintDialog()
-                    dlg.UseEXDialog = True
-                    dlg.Document = doc
-                    If dlg.ShowDialog() = DialogResult.OK Then doc.Print()
-                End Using
+                Dim doc As New ImagePrintDocument(shot)
+                Dim dlg As New PrintDialog()
+                dlg.UseEXDialog = True
+                dlg.Document = doc
+                If dlg.ShowDialog() = DialogResult.OK Then
+                    doc.Print()
+                End If
+                dlg.Dispose()
+                doc.Dispose()
                 shot.Dispose()
             Case ImageOutputModeType.SaveAs
-                Using dlg As New SaveFileDialog()
-                    dlg.DefaultExt = My.Settings.ImageOutputSaveImageFormat
-                    If dlg.ShowDialog() = DialogResult.OK Then
-                        shot.Save(dlg.FileName, GetImageFormat(IO.Path.GetExtension(dlg.FileName).TrimStart("."c)))
-                    End If
-                End Using
+                Dim dlg As New SaveFileDialog()
+                dlg.DefaultExt = My.Settings.ImageOutputSaveImageFormat
+                If dlg.ShowDialog() = DialogResult.OK Then
+                    shot.Save(dlg.FileName, GetImageFormat(IO.Path.GetExtension(dlg.FileName).TrimStart("."c)))
+                End If
+                dlg.Dispose()
                 shot.Dispose()
             Case ImageOutputModeType.SaveDirect
                 shot.Save(GetSaveDirectFileName(DateTime.Now), GetImageFormat(My.Settings.ImageOutputSaveImageFormat))

@@ -1,6 +1,7 @@
 ' Stands in for the obfuscator's hidden holders that ImageEditor calls. Their data is not part of
 ' the project: each string member returns a placeholder made from its own name, and the resources
-' opened under those names ship as blank placeholders (Resources\Blank.cur, Resources\Blank.png).
+' opened under those names ship as blank placeholders (Resources\Cursors\Class15.smethod_16.cur to
+' Class15.smethod_24.cur, Resources\Blank.png).
 
 ''' <summary>
 ''' Hidden strings: the editor's cursor resource names and its messages.

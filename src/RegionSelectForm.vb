@@ -464,7 +464,11 @@ Partial Public NotInheritable Class RegionSelectForm
         Dim box As Rectangle = Me.captureBox
         If Me.anchor = AnchorStyles.Bottom Then box.Location = New Point(Me.Width - box.Width, Me.Height - box.Height)
         If box.Contains(e.Location) Then
-            Me.anchor = If(Me.anchor = AnchorStyles.Bottom, AnchorStyles.Top, AnchorStyles.Bottom)
+            If Me.anchor = AnchorStyles.Bottom Then
+                Me.anchor = AnchorStyles.Top
+            Else
+                Me.anchor = AnchorStyles.Bottom
+            End If
         End If
 
         Me.Invalidate()

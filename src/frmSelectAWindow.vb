@@ -246,7 +246,11 @@ Public Class frmSelectAWindow
         Dim helpRect As Rectangle = helpTextRectangle
         If helpTextAnchor = AnchorStyles.Bottom Then helpRect.Location = New Point(Me.Width - helpRect.Width, Me.Height - helpRect.Height)
         If helpRect.Contains(mea.Location) Then
-            helpTextAnchor = If(helpTextAnchor = AnchorStyles.Bottom, AnchorStyles.Top, AnchorStyles.Bottom)
+            If helpTextAnchor = AnchorStyles.Bottom Then
+                helpTextAnchor = AnchorStyles.Top
+            Else
+                helpTextAnchor = AnchorStyles.Bottom
+            End If
         End If
 
         Invalidate()

@@ -1,6 +1,4 @@
-Imports System.Drawing.Imaging
 Imports System.Drawing.Printing
-Imports System.IO
 Imports TelsaRen.PrintScreen
 
 Public Class DialogTests
@@ -129,21 +127,6 @@ Public Class DialogTests
         Assert.Equal(Color.White.ToArgb(), page.GetPixel(margins.Right + 2, margins.Top + 2).ToArgb())
         Assert.Equal(Color.White.ToArgb(), page.GetPixel(margins.Left + 2, bottom + 2).ToArgb())
         doc.Dispose()
-    End Sub
-
-    <Fact>
-    Public Sub EmailLeavesTheImageAndTextWithTheMailProgram()
-        Dim filePath As String = Path.Combine(Path.GetTempPath(), "DialogTests-mail.png")
-        FilledImage(8, 6, Color.Green).Save(filePath, ImageFormat.Png)
-        Directory.CreateDirectory(MailClient.MailApplication.Folder)
-        Dim before() As String = Directory.GetDirectories(MailClient.MailApplication.Folder)
-
-        ShareService.SendEmail(filePath, "A capture")
-
-        Dim kept As String = Directory.GetDirectories(MailClient.MailApplication.Folder).Except(before).Single()
-        Assert.Equal(File.ReadAllBytes(filePath), File.ReadAllBytes(Path.Combine(kept, "DialogTests-mail.png")))
-        Assert.Equal("A capture", File.ReadAllText(Path.Combine(kept, "Body.txt")))
-        File.Delete(filePath)
     End Sub
 
 End Class

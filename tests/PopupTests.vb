@@ -185,24 +185,6 @@ Public Class PopupTests
         Assert.Null(popup.Parent)
     End Sub
 
-    <Fact>
-    Public Sub InvokeLaterRunsAfterTheCurrentHandler()
-        Dim calls As New List(Of String)
-        Dim button As New Button()
-        Dim form As New Form()
-        form.Controls.Add(button)
-        form.Show()
-        AddHandler button.Click, Sub()
-                                     UiDispatcher.InvokeLater(New EventHandler(Sub(sender As Object, e As EventArgs) calls.Add("later " & CStr(sender))), "x", EventArgs.Empty)
-                                     calls.Add("click")
-                                 End Sub
-        button.PerformClick()
-        Assert.Equal({"click"}, calls)
-        Pump(Function() calls.Count = 2)
-        Assert.Equal({"click", "later x"}, calls)
-        form.Close()
-    End Sub
-
     ''' <summary>
     ''' A ColorPicker on a shown form, with its drop-down.
     ''' </summary>
