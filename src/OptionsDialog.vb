@@ -4,8 +4,6 @@
 ''' </summary>
 Public Class OptionsDialog
 
-    Private filenameHelpFormats() As String = _
-        {"%yyyy%", "%MM%", "%dd%", "%HH%", "%mm%", "%ss%", "%sss%", "%appDir%"}
     Private Sub OptionsDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ComboBoxCaptureKey.Items.Add(ResourceStringReader.LookupString(517480706))
         For i As Integer = 0 To 9
