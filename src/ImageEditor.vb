@@ -661,8 +661,10 @@ Partial Public NotInheritable Class ImageEditor
 
         If Not CanCrop Then Return
 
-        ' commit any changes
+        ' commit any changes; the commit clears the selection, so its bounds are kept for the crop
+        Dim selectionBounds As Rectangle = m_SelectionBounds
         CommitTempLayer()
+        m_SelectionBounds = selectionBounds
 
         ' crop the image
         Dim bitmap0 As New Bitmap(m_SelectionBounds.Width, m_SelectionBounds.Height)

@@ -261,6 +261,12 @@ Public Class EditorTests
         form.MenuItemEditUndo.PerformClick()
         Assert.Equal("100, 80", form.ToolStripStatusLabelImageSize.Text)
         Assert.True(editor.AutoScrollMinSize.Width > 100)
+
+        ' A moved selection is merged, then cropped where it now lies.
+        Drag(editor, New Point(0, 0), New Point(30, 20))
+        Drag(editor, New Point(10, 10), New Point(60, 50))
+        form.MenuItemImageCropToSelection.PerformClick()
+        Assert.Equal(New Size(30, 20), editor.ImageSize)
         form.Close()
     End Sub
 
