@@ -4,6 +4,7 @@
 Public NotInheritable Class GForm2
     Public Sub New(image As Image)
         Me.InitializeComponent()
+        Me.imageSize = image.Size
         ' Assigning a Value above the designer Maximum of 5000 throws, so large captures are
         ' clamped first.
         Me.NumericUpDownHeight.Value = Math.Min(image.Height, 5000)
@@ -12,11 +13,15 @@ Public NotInheritable Class GForm2
         ' the designer gave the anchor control.
         Me.UpdateAnchor()
         ' Percentage starts checked, so this handler never fires on its own at startup. Calling it
-        ' here disables width, height and the equal-size box until Absolute is picked.
+        ' here disables width, height and the aspect box until Absolute is picked.
         Me.RadioButtonAbsolute_CheckedChanged(Nothing, Nothing)
     End Sub
 
     Private alignment As ContentAlignment = ContentAlignment.TopLeft
+    ' The image's size, whose ratio the aspect box keeps, and the flag that stops the width and
+    ' height handlers from answering each other's change.
+    Private imageSize As Size
+    Private aspectLocked As Boolean = False
 
     Private Sub UpdateAnchor()
         ' Setting SelectedIndex raises SelectedIndexChanged, and that handler calls back into this
@@ -99,23 +104,27 @@ Public NotInheritable Class GForm2
 
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAspect.CheckedChanged
         If Me.CheckBoxAspect.Checked Then
-            Me.NumericUpDownHeight.Value = Me.NumericUpDownWidth.Value
+            Me.NumericUpDown1_ValueChanged(sender, e)
         End If
     End Sub
 
     Private Sub NumericUpDown1_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDownWidth.ValueChanged
-        If Me.CheckBoxAspect.Checked Then
-            Me.NumericUpDownHeight.Value = Me.NumericUpDownWidth.Value
+        If Me.CheckBoxAspect.Checked AndAlso Not Me.aspectLocked Then
+            Me.aspectLocked = True
+            Me.NumericUpDownHeight.Value = Math.Min(Math.Round(Me.NumericUpDownWidth.Value * Me.imageSize.Height / Me.imageSize.Width), Me.NumericUpDownHeight.Maximum)
+            Me.aspectLocked = False
         End If
     End Sub
 
     ''' <summary>
-    ''' The width and height handlers set each other. The loop ends because NumericUpDown raises
-    ''' ValueChanged only when the value actually differs.
+    ''' The width and height handlers set each other at the image's ratio. The flag stops each
+    ''' from answering the other's change, so a typed value is not rounded back.
     ''' </summary>
     Private Sub NumericUpDown2_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDownHeight.ValueChanged
-        If Me.CheckBoxAspect.Checked Then
-            Me.NumericUpDownWidth.Value = Me.NumericUpDownHeight.Value
+        If Me.CheckBoxAspect.Checked AndAlso Not Me.aspectLocked Then
+            Me.aspectLocked = True
+            Me.NumericUpDownWidth.Value = Math.Min(Math.Round(Me.NumericUpDownHeight.Value * Me.imageSize.Width / Me.imageSize.Height), Me.NumericUpDownWidth.Maximum)
+            Me.aspectLocked = False
         End If
     End Sub
 

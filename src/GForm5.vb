@@ -2,9 +2,14 @@ Imports System.Drawing.Drawing2D
 
 Public Class GForm5
     Private alignment As ContentAlignment = ContentAlignment.TopLeft
+    ' The image's size, whose ratio the lock keeps, and the flag that stops the width and height
+    ' handlers from answering each other's change.
+    Private imageSize As Size
+    Private aspectLocked As Boolean = False
 
     Public Sub New(ByVal image As Image)
         Me.InitializeComponent()
+        Me.imageSize = image.Size
         ' init with original size
         Me.NumericUpDownHeight.Value = Math.Min(image.Height, 5000)
         Me.NumericUpDownWidth.Value = Math.Min(image.Width, 5000)
@@ -15,26 +20,28 @@ Public Class GForm5
     End Sub
 
     ''' <summary>
-    ''' Turning the lock on copies width into height, so locked sides are equal, not kept at the
-    ''' image's ratio.
+    ''' Turning the lock on sets the height from the width at the image's ratio.
     ''' </summary>
     Private Sub NumericUpDownSizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBoxAspect.CheckedChanged
         If Me.CheckBoxAspect.Checked Then
-            Me.NumericUpDownHeight.Value = Me.NumericUpDownWidth.Value
+            Me.NumericUpDownWidth_ValueChanged(sender, e)
         End If
     End Sub
 
     Private Sub NumericUpDownWidth_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NumericUpDownWidth.ValueChanged
-        If Me.CheckBoxAspect.Checked Then
-            ' The echo from the height handler stops because ValueChanged fires only when the
-            ' value changes.
-            Me.NumericUpDownHeight.Value = Me.NumericUpDownWidth.Value
+        If Me.CheckBoxAspect.Checked AndAlso Not Me.aspectLocked Then
+            ' The flag stops the height handler from rounding the width back.
+            Me.aspectLocked = True
+            Me.NumericUpDownHeight.Value = Math.Min(Math.Round(Me.NumericUpDownWidth.Value * Me.imageSize.Height / Me.imageSize.Width), Me.NumericUpDownHeight.Maximum)
+            Me.aspectLocked = False
         End If
     End Sub
 
     Private Sub NumericUpDownHeight_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NumericUpDownHeight.ValueChanged
-        If Me.CheckBoxAspect.Checked Then
-            Me.NumericUpDownWidth.Value = Me.NumericUpDownHeight.Value
+        If Me.CheckBoxAspect.Checked AndAlso Not Me.aspectLocked Then
+            Me.aspectLocked = True
+            Me.NumericUpDownWidth.Value = Math.Min(Math.Round(Me.NumericUpDownHeight.Value * Me.imageSize.Width / Me.imageSize.Height), Me.NumericUpDownWidth.Maximum)
+            Me.aspectLocked = False
         End If
     End Sub
 

@@ -1,7 +1,12 @@
 Public NotInheritable Class ImageResizeDialog
     Dim AnchorValue As System.Drawing.ContentAlignment = Drawing.ContentAlignment.TopLeft
+    ' The image's size, whose ratio the aspect box keeps, and the flag that stops the width and
+    ' height handlers from answering each other's change.
+    Dim ImageSize As Drawing.Size
+    Dim AspectLocked As Boolean = False
     Public Sub New(ByVal img As Drawing.Image)
         InitializeComponent()
+        ImageSize = img.Size
         NumericUpDownHeight.Value = Math.Min(img.Height, 5000)
         NumericUpDownWidth.Value = Math.Min(img.Width, 5000)
         ' Brings the picker and the combo box in line with the starting TopLeft value, since the
@@ -74,21 +79,25 @@ Public NotInheritable Class ImageResizeDialog
 
     Private Sub CheckBoxAspect_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxAspect.CheckedChanged
         If (CheckBoxAspect.Checked) Then
-            NumericUpDownHeight.Value = NumericUpDownWidth.Value
+            NumericUpDownWidth_ValueChanged(sender, e)
         End If
     End Sub
 
     Private Sub NumericUpDownWidth_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDownWidth.ValueChanged
-        ' Setting Height raises the height handler, which writes the same value back;
-        ' NumericUpDown raises no event for an unchanged value, so this stops after one round.
-        If (CheckBoxAspect.Checked) Then
-            NumericUpDownHeight.Value = NumericUpDownWidth.Value
+        ' Height follows at the image's ratio, rounded and kept within its box. The lock stops the
+        ' height handler from rounding the width back.
+        If (CheckBoxAspect.Checked) AndAlso Not AspectLocked Then
+            AspectLocked = True
+            NumericUpDownHeight.Value = Math.Min(Math.Round(NumericUpDownWidth.Value * ImageSize.Height / ImageSize.Width), NumericUpDownHeight.Maximum)
+            AspectLocked = False
         End If
     End Sub
 
     Private Sub NumericUpDownHeight_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDownHeight.ValueChanged
-        If (CheckBoxAspect.Checked) Then
-            NumericUpDownWidth.Value = NumericUpDownHeight.Value
+        If (CheckBoxAspect.Checked) AndAlso Not AspectLocked Then
+            AspectLocked = True
+            NumericUpDownWidth.Value = Math.Min(Math.Round(NumericUpDownHeight.Value * ImageSize.Width / ImageSize.Height), NumericUpDownWidth.Maximum)
+            AspectLocked = False
         End If
     End Sub
     Public Function ResizeImage(ByVal img1 As Drawing.Image) As Drawing.Image

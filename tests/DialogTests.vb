@@ -53,7 +53,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub CanvasSizeDialogSizesByPercentageOrAbsoluteWithEqualSides()
+    Public Sub CanvasSizeDialogSizesByPercentageOrAbsoluteKeepingTheAspect()
         ' Wider than the 5000 the size boxes hold: the dialog still opens.
         Dim source As Bitmap = FilledImage(6000, 40, Color.Red)
         Dim dlg As New ImageResizeDialog(source)
@@ -67,10 +67,14 @@ Public Class DialogTests
         dlg.NumericUpDownWidth.Value = 30
         dlg.NumericUpDownHeight.Value = 10
         Assert.Equal(New Size(30, 10), dlg.ResizeImage(source).Size)
+        ' The image is 150 times as wide as high; a typed side is not rounded back by the other.
+        dlg.NumericUpDownWidth.Value = 300
         dlg.CheckBoxAspect.Checked = True
-        Assert.Equal(New Size(30, 30), dlg.ResizeImage(source).Size)
-        dlg.NumericUpDownHeight.Value = 12
-        Assert.Equal(New Size(12, 12), dlg.ResizeImage(source).Size)
+        Assert.Equal(New Size(300, 2), dlg.ResizeImage(source).Size)
+        dlg.NumericUpDownHeight.Value = 4
+        Assert.Equal(New Size(600, 4), dlg.ResizeImage(source).Size)
+        dlg.NumericUpDownWidth.Value = 301
+        Assert.Equal(New Size(301, 2), dlg.ResizeImage(source).Size)
         dlg.Close()
     End Sub
 
@@ -94,7 +98,8 @@ Public Class DialogTests
         dlg.NumericUpDownHeight.Value = 3
         Assert.Equal(New Size(7, 3), dlg.ResizeImage(source).Size)
         dlg.CheckBoxAspect.Checked = True
-        Assert.Equal(New Size(7, 7), dlg.ResizeImage(source).Size)
+        dlg.NumericUpDownWidth.Value = 25
+        Assert.Equal(New Size(25, 10), dlg.ResizeImage(source).Size)
         dlg.Close()
     End Sub
 
