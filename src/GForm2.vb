@@ -153,31 +153,31 @@ Public NotInheritable Class GForm2
         ' drawn at -100, so its middle 100 columns show.
         Select Case Me.alignment
             Case ContentAlignment.TopLeft
-                graphic.DrawImage(sourceImage, 0, 0)
+                graphic.DrawImage(sourceImage, 0, 0, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.TopCenter
-                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, 0)
+                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, 0, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.TopRight
-                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, 0)
+                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, 0, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.MiddleLeft
-                graphic.DrawImage(sourceImage, 0, (img_Size.Height - sourceImage.Height) \ 2)
+                graphic.DrawImage(sourceImage, 0, (img_Size.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.MiddleCenter
-                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, (img_Size.Height - sourceImage.Height) \ 2)
+                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, (img_Size.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.MiddleRight
-                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, (img_Size.Height - sourceImage.Height) \ 2)
+                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, (img_Size.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.BottomLeft
-                graphic.DrawImage(sourceImage, 0, img_Size.Height - sourceImage.Height)
+                graphic.DrawImage(sourceImage, 0, img_Size.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.BottomCenter
-                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, img_Size.Height - sourceImage.Height)
+                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, img_Size.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.BottomRight
-                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, img_Size.Height - sourceImage.Height)
+                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, img_Size.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
                 Exit Select
         End Select
         ' Only the Graphics is released here. The caller owns the returned bitmap and must dispose

@@ -122,25 +122,25 @@ Public NotInheritable Class ImageResizeDialog
         graph = Drawing.Graphics.FromImage(img)
         Select Case AnchorValue
             Case Drawing.ContentAlignment.TopLeft
-                graph.DrawImage(img1, 0, 0)
+                graph.DrawImage(img1, 0, 0, img1.Width, img1.Height)
             Case Drawing.ContentAlignment.TopCenter
                 ' A canvas smaller than the image gives a negative offset and crops it; for
                 ' example, (100 - 51) \ 2 = 24.
-                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, 0)
+                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, 0, img1.Width, img1.Height)
             Case Drawing.ContentAlignment.TopRight
-                graph.DrawImage(img1, newsize.Width - img1.Width, 0)
+                graph.DrawImage(img1, newsize.Width - img1.Width, 0, img1.Width, img1.Height)
             Case Drawing.ContentAlignment.MiddleLeft
-                graph.DrawImage(img1, 0, (newsize.Height - img1.Height) \ 2)
+                graph.DrawImage(img1, 0, (newsize.Height - img1.Height) \ 2, img1.Width, img1.Height)
             Case Drawing.ContentAlignment.MiddleCenter
-                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, (newsize.Height - img1.Height) \ 2)
+                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, (newsize.Height - img1.Height) \ 2, img1.Width, img1.Height)
             Case Drawing.ContentAlignment.MiddleRight
-                graph.DrawImage(img1, newsize.Width - img1.Width, (newsize.Height - img1.Height) \ 2)
+                graph.DrawImage(img1, newsize.Width - img1.Width, (newsize.Height - img1.Height) \ 2, img1.Width, img1.Height)
             Case Drawing.ContentAlignment.BottomLeft
-                graph.DrawImage(img1, 0, newsize.Height - img1.Height)
+                graph.DrawImage(img1, 0, newsize.Height - img1.Height, img1.Width, img1.Height)
             Case Drawing.ContentAlignment.BottomCenter
-                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, (newsize.Height - img1.Height))
+                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, (newsize.Height - img1.Height), img1.Width, img1.Height)
             Case Drawing.ContentAlignment.BottomRight
-                graph.DrawImage(img1, newsize.Width - img1.Width, (newsize.Height - img1.Height))
+                graph.DrawImage(img1, newsize.Width - img1.Width, (newsize.Height - img1.Height), img1.Width, img1.Height)
         End Select
         graph.Dispose()
         ' The caller owns the new bitmap; img1 is left as passed.
