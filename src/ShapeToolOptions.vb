@@ -103,7 +103,7 @@ Partial Public Class ShapeToolOptions
     End Sub
 
     Private Sub ToolStripComboBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ToolStripComboBox1.KeyPress
-        e.Handled = Not (Not System.Text.RegularExpressions.Regex.IsMatch(CStr(e.KeyChar), "[0-9\b]") OrElse Char.IsControl(e.KeyChar))
+        e.Handled = Not (System.Text.RegularExpressions.Regex.IsMatch(CStr(e.KeyChar), "[0-9\b]") OrElse Char.IsControl(e.KeyChar))
 
         ' Enter is swallowed and only closes the drop-down.
         If CStr(e.KeyChar) = vbCr Then
