@@ -486,6 +486,8 @@ Partial Public NotInheritable Class AeroGlassExtender
                 g.SmoothingMode = SmoothingMode.HighSpeed
                 g.DrawPath(myPen, path)
                 myPen.Dispose()
+                outerRegion.Dispose()
+                path.Dispose()
             End If
         End Sub
 

@@ -187,7 +187,9 @@ Partial Public NotInheritable Class ColorPicker
           Dim _XCoord As Integer = 4 + ((_X Mod 8) * 24)
           Dim _YCoord As Integer = 4 + ((_X \ 8) * 24)
 
-          _Graphics.FillRectangle(New SolidBrush(_Color), _XCoord, _YCoord, 20, 20)
+          Dim _Brush As New SolidBrush(_Color)
+          _Graphics.FillRectangle(_Brush, _XCoord, _YCoord, 20, 20)
+          _Brush.Dispose()
           ControlPaint.DrawBorder3D(_Graphics, _XCoord, _YCoord, 20, 20, Border3DStyle.Sunken)
 
           If _X = Me._PickedIndex Then

@@ -388,13 +388,15 @@ Partial Public NotInheritable Class ImageEditor
 
     ' get color at image position
     Public Function GetColorAt(ByVal point As Point) As Color
-        ' Static locals keep the last point and colour between calls, and a repeat of the same
-        ' point returns the saved colour. Out-of-range points return black and are not saved.
+        ' Static locals keep the last point, image and colour between calls, and a repeat of the
+        ' same point on the same image returns the saved colour. Every edit replaces m_Image, so an
+        ' edit ends the repeat. Out-of-range points return black and are not saved.
         Static lastPoint As Point = Point.Empty
+        Static lastImage As Image = Nothing
         Static lastColor As Color = Color.Black
 
         ' short-circuit color picking if the same point as last pixel gives same result
-        If point = lastPoint Then
+        If point = lastPoint AndAlso m_Image Is lastImage Then
             Return lastColor
         End If
 
@@ -406,6 +408,7 @@ Partial Public NotInheritable Class ImageEditor
 
         ' get color from point
         lastPoint = point
+        lastImage = m_Image
         ' m_Image must be a Bitmap here.
         lastColor = DirectCast(m_Image, Bitmap).GetPixel(point.X, point.Y)
         Return lastColor
@@ -488,8 +491,8 @@ Partial Public NotInheritable Class ImageEditor
 
         If Not CanCut Then Return
 
-        Copy()
-        Delete()
+        ' The selection is deleted only once it is on the clipboard.
+        If Copy() Then Delete()
     End Sub
 
     Public ReadOnly Property CanCopy() As Boolean
@@ -503,22 +506,23 @@ Partial Public NotInheritable Class ImageEditor
         Dim bitmap2 As New Bitmap(controlImage.Width, controlImage.Height)
         Dim graphics0 As Graphics = Graphics.FromImage(bitmap2)
         ' A white fill first, so transparent areas come out white on the clipboard. CanvasImage
-        ' returns a new image, so it is disposed here.
+        ' returns a new image, so it is disposed here; bitmap2 stays with the clipboard.
         graphics0.Clear(Color.White)
         graphics0.DrawImage(controlImage, 0, 0)
         My.Computer.Clipboard.SetImage(bitmap2)
+        graphics0.Dispose()
         controlImage.Dispose()
     End Sub
 
-    Public Sub Copy()
+    Public Function Copy() As Boolean
         If (MouseButtons <> MouseButtons.None) Then
-            Return 'A hack here... Mouse wheel fires when putting mouse down.
+            Return False 'A hack here... Mouse wheel fires when putting mouse down.
         End If
 
-        If Not CanCopy Then Return
+        If Not CanCopy Then Return False
 
-        ' Any exception, such as the clipboard being held by another process, is swallowed, so
-        ' Copy never throws.
+        ' Any exception, such as the clipboard being held by another process, is caught and
+        ' reported as False, so Copy never throws.
         Try
             Dim selectionImage As New Bitmap(m_SelectionBounds.Width, m_SelectionBounds.Height)
             Dim g As Graphics = Graphics.FromImage(selectionImage)
@@ -532,9 +536,11 @@ Partial Public NotInheritable Class ImageEditor
             g.Dispose()
 
             My.Computer.Clipboard.SetImage(selectionImage)
+            Return True
         Catch ex As Exception
+            Return False
         End Try
-    End Sub
+    End Function
 
     Public ReadOnly Property CanPaste() As Boolean
         Get
@@ -1382,6 +1388,7 @@ Partial Public NotInheritable Class ImageEditor
                                         shapeGraphics.FillPath(m_FillBrush, roundedPath)
                                     End If
                                     shapeGraphics.DrawPath(m_Pen, roundedPath)
+                                    roundedPath.Dispose()
 
                                 Case ShapeKind.Circle, ShapeKind.FilledCircle
                                     shapeRect = Painter.NormalizeRectangle(shapeRect)
@@ -2321,6 +2328,7 @@ Partial Public NotInheritable Class ImageEditor
                 result = New Bitmap(loaded.Width, loaded.Height)
                 g = Graphics.FromImage(result)
                 g.DrawImageUnscaled(loaded, 0, 0)
+                g.Dispose()
                 loaded.Dispose()
                 stream.Close()
                 stream.Dispose()

@@ -402,5 +402,8 @@ Public Class frmSelectAWindow
         brush.Dispose()
         pen.Dispose()
         brush2.Dispose()
+        frameRegion.Dispose()
+        innerPath.Dispose()
+        outerPath.Dispose()
     End Sub
 End Class
