@@ -267,6 +267,9 @@ Partial Public NotInheritable Class ImageEditor
                             g.DrawImage(m_imgBuff, dragImage, dragImage, GraphicsUnit.Pixel)
                             g.Dispose()
                             PushImage(image)
+                        End If
+                        ' The buffer is made anew by the next press, from the image as it is then.
+                        If m_imgBuff IsNot Nothing Then
                             m_imgBuff.Dispose()
                             m_imgBuff = Nothing
                         End If

@@ -421,6 +421,11 @@ Partial Public NotInheritable Class ImageEditor
     ''' passed in. Without clearing, the old image is handed to the undo buffer, which disposes it.
     ''' </summary>
     Public Sub SetImage(ByVal newImage As Image, ByVal clearUndoBuffer As Boolean)
+        ' Text and a floating selection belong to the old image; its callers pass an image that
+        ' already shows them (CanvasImage), so they are merged there and do not float on.
+        CommitText()
+        CommitTempLayer()
+
         ' do we need to clear the undo buffer as well?
         If clearUndoBuffer Then
             _undobuffer.Clear()
@@ -529,7 +534,7 @@ Partial Public NotInheritable Class ImageEditor
             ' A white background fills transparent pixels before they go to the clipboard.
             g.Clear(Color.White)
             If m_imgTempLayer IsNot Nothing Then
-                g.DrawImage(m_imgTempLayer, 0, 0)
+                g.DrawImage(m_imgTempLayer, New Rectangle(0, 0, m_SelectionBounds.Width, m_SelectionBounds.Height))
             Else
                 g.DrawImage(m_Image, New Rectangle(0, 0, m_SelectionBounds.Width, m_SelectionBounds.Height), m_SelectionBounds, GraphicsUnit.Pixel)
             End If
@@ -648,6 +653,7 @@ Partial Public NotInheritable Class ImageEditor
             Return 'A hack here... Mouse wheel fires when putting mouse down.
         End If
 
+        CommitTempLayer()
         Dim image As Image = ImageFilters.ToGrayscale(m_Image)
         _undobuffer.Push(m_Image)
         m_Image = image
@@ -702,7 +708,9 @@ Partial Public NotInheritable Class ImageEditor
             Return 'A hack here... Mouse wheel fires when putting mouse down.
         End If
 
-        ' Each transform works on a clone, because the undo buffer disposes the old image.
+        ' A floating selection is merged first, so it turns with the image. Each transform works on
+        ' a clone, because the undo buffer disposes the old image.
+        CommitTempLayer()
         Dim image As Image = DirectCast(m_Image.Clone, Image)
         image.RotateFlip(RotateFlipType.RotateNoneFlipX)
         _undobuffer.Push(m_Image)
@@ -716,6 +724,7 @@ Partial Public NotInheritable Class ImageEditor
             Return 'A hack here... Mouse wheel fires when putting mouse down.
         End If
 
+        CommitTempLayer()
         Dim image As Image = DirectCast(m_Image.Clone, Image)
         ' Rotating 180 degrees and then flipping horizontally gives a vertical flip.
         image.RotateFlip(RotateFlipType.Rotate180FlipX)
@@ -730,6 +739,7 @@ Partial Public NotInheritable Class ImageEditor
             Return 'A hack here... Mouse wheel fires when putting mouse down.
         End If
 
+        CommitTempLayer()
         Dim image As Image = DirectCast(m_Image.Clone, Image)
         ' A quarter turn swaps width and height, so the scroll extent is recalculated. 180-degree
         ' turns and flips keep the size.
@@ -747,6 +757,7 @@ Partial Public NotInheritable Class ImageEditor
             Return 'A hack here... Mouse wheel fires when putting mouse down.
         End If
 
+        CommitTempLayer()
         Dim image As Image = DirectCast(m_Image.Clone, Image)
         image.RotateFlip(RotateFlipType.Rotate180FlipNone)
         _undobuffer.Push(m_Image)
@@ -760,6 +771,7 @@ Partial Public NotInheritable Class ImageEditor
             Return 'A hack here... Mouse wheel fires when putting mouse down.
         End If
 
+        CommitTempLayer()
         Dim image As Image = DirectCast(m_Image.Clone, Image)
         image.RotateFlip(RotateFlipType.Rotate270FlipNone)
         _undobuffer.Push(m_Image)
@@ -1331,9 +1343,9 @@ Partial Public NotInheritable Class ImageEditor
                             End If
                             drawGraphics.DrawPath(m_Pen, m_DrawPath)
                             drawGraphics.Dispose()
-                            If Not m_Antialias Then
+                            If Not m_Antialias AndAlso New Rectangle(Point.Empty, bufferImage.Size).Contains(Point.Round(m_DrawPath.PathPoints(0))) Then
                                 ' Without antialiasing, the first point's pixel is set directly,
-                                ' so the start of a stroke is always marked.
+                                ' so the start of a stroke on the image is always marked.
                                 DirectCast(bufferImage, Bitmap).SetPixel(CInt(m_DrawPath.PathPoints(0).X), CInt(m_DrawPath.PathPoints(0).Y), m_Pen.Color)
                             End If
                         End If
@@ -1419,7 +1431,7 @@ Partial Public NotInheritable Class ImageEditor
                             eraseGraphics.CompositingMode = CompositingMode.SourceCopy
                             eraseGraphics.DrawPath(m_Pen, m_DrawPath)
                             eraseGraphics.Dispose()
-                            If Not m_Antialias Then
+                            If Not m_Antialias AndAlso New Rectangle(Point.Empty, bufferImage.Size).Contains(Point.Round(m_DrawPath.PathPoints(0))) Then
                                 DirectCast(bufferImage, Bitmap).SetPixel(CInt(m_DrawPath.PathPoints(0).X), CInt(m_DrawPath.PathPoints(0).Y), Color.White)
                             End If
                         End If
@@ -1599,8 +1611,7 @@ Partial Public NotInheritable Class ImageEditor
             ' Escape merges a floating selection into the image but throws away any text being
             ' typed without drawing it.
             CommitTempLayer()
-            m_DrawPath = Nothing
-            m_DragBounds = Rectangle.Empty
+            EndStroke()
             m_SelectionBounds = Rectangle.Empty
             m_sText = ""
             m_MarkerPoint = Point.Empty

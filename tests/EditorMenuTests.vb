@@ -19,6 +19,10 @@ Public Class EditorMenuTests
         Assert.Equal(New Size(150, 60), editor.ImageSize)
         Assert.Equal("150, 60", form.ToolStripStatusLabelImageSize.Text)
 
+        ' A moved selection is resized with the image and does not float on at its old place.
+        DrawRedBox(editor, New Point(0, 0), New Point(20, 20))
+        Drag(editor, New Point(0, 0), New Point(20, 20))
+        Drag(editor, New Point(10, 10), New Point(50, 30))
         Using driver As New ModalDriver(Of GForm5)(
             Sub(dlg)
                 dlg.NumericUpDownPercentage.Value = 50
@@ -27,6 +31,8 @@ Public Class EditorMenuTests
             form.MenuItemImageResize.PerformClick()
         End Using
         Assert.Equal(New Size(75, 30), editor.ImageSize)
+        editor.CommitTempLayer()
+        Assert.NotEqual(Color.Red.ToArgb(), PixelAt(editor, 50, 25).ToArgb())
         editor.Undo()
         Assert.Equal(New Size(150, 60), editor.ImageSize)
         form.Close()

@@ -69,6 +69,10 @@ Public Class EditorTests
         Drag(editor, New Point(60, 40), New Point(90, 40))
         AssertColor(Color.Black, PixelAt(editor, 76, 40))
         AssertColor(Color.White, PixelAt(editor, 76, 46))
+        ' A stroke may start in the margin beside the image; its preview is painted meanwhile.
+        Raise(editor, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 4, 78, 0))
+        editor.DrawToBitmap(New Bitmap(editor.Width, editor.Height), editor.ClientRectangle)
+        Raise(editor, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 4, 78, 0))
         editor.DropShadow = True
         Drag(editor, New Point(60, 50), New Point(90, 50))
         Assert.True(PixelAt(editor, 76, 56).R < 250)
@@ -135,6 +139,21 @@ Public Class EditorTests
         AssertColor(block, PixelAt(editor, 31, 15))
         Assert.InRange(CInt(block.R), 1, 254)
         AssertColor(Color.Black, PixelAt(editor, 60, 60))
+        ' After a click with the tool and two undos, the stroke is not pasted back.
+        Click(editor, New Point(60, 60))
+        editor.Undo()
+        editor.Undo()
+        Drag(editor, New Point(0, 0), New Point(48, 48))
+        AssertColor(Color.Black, PixelAt(editor, 24, 8))
+
+        ' Escape in the middle of an erase stroke gives the pen its colour back.
+        editor.ToolMode = ImageEditor.EditorTool.Erase
+        Raise(editor, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 18, 66, 0))
+        PressKey(editor, Keys.Escape)
+        Raise(editor, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 18, 66, 0))
+        editor.ToolMode = ImageEditor.EditorTool.Line
+        Drag(editor, New Point(10, 58), New Point(40, 58))
+        AssertColor(Color.Blue, PixelAt(editor, 26, 58))
         form.Close()
     End Sub
 
@@ -245,6 +264,13 @@ Public Class EditorTests
         AssertColor(Color.Red, PixelAt(editor, 0, 79))
         form.MenuItemImageFlipVertical.PerformClick()
         AssertColor(Color.Red, PixelAt(editor, 0, 0))
+        ' A selection lifted by a click inside it turns with the image.
+        editor.ToolMode = ImageEditor.EditorTool.Select
+        Drag(editor, New Point(0, 0), New Point(10, 10))
+        Click(editor, New Point(5, 5))
+        form.MenuItemImageFlipHorizontal.PerformClick()
+        AssertColor(Color.Red, PixelAt(editor, 99, 0))
+        form.MenuItemImageFlipHorizontal.PerformClick()
 
         form.MenuItemEffectsBlackWhite.PerformClick()
         Dim grey As Color = PixelAt(editor, 0, 0)
