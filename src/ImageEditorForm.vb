@@ -768,9 +768,9 @@ Partial Public NotInheritable Class ImageEditorForm
          MenuItemImageResize.Click
 
         Try
-            Dim dlg As GForm5
+            Dim dlg As ImageScaleDialog
             Dim img As Image = Me.ImageEditControl1.CanvasImage
-            dlg = New GForm5(img)
+            dlg = New ImageScaleDialog(img)
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim newImage As Image = dlg.ResizeImage(img)
                 Me.ImageEditControl1.SetImage(newImage, False)

@@ -84,7 +84,7 @@ Public Class DialogTests
         Using g As Graphics = Graphics.FromImage(source)
             g.FillRectangle(Brushes.Blue, 5, 0, 5, 4)
         End Using
-        Dim dlg As New GForm5(source)
+        Dim dlg As New ImageScaleDialog(source)
         dlg.Show()
         dlg.NumericUpDownPercentage.Value = 200
         dlg.ComboBoxResampling.SelectedIndex = 3
@@ -106,7 +106,7 @@ Public Class DialogTests
     <Fact>
     Public Sub ResizeDialogKeepsEachSideBetween1And5000()
         Dim source As Bitmap = FilledImage(6000, 20, Color.Red)
-        Dim dlg As New GForm5(source)
+        Dim dlg As New ImageScaleDialog(source)
         dlg.Show()
         Assert.Equal(New Size(5000, 20), dlg.ResizeImage(source).Size)
         dlg.NumericUpDownPercentage.Value = 0

@@ -23,7 +23,7 @@ Public Class EditorMenuTests
         DrawRedBox(editor, New Point(0, 0), New Point(20, 20))
         Drag(editor, New Point(0, 0), New Point(20, 20))
         Drag(editor, New Point(10, 10), New Point(50, 30))
-        Using driver As New ModalDriver(Of GForm5)(
+        Using driver As New ModalDriver(Of ImageScaleDialog)(
             Sub(dlg)
                 dlg.NumericUpDownPercentage.Value = 50
                 dlg.ButtonOK.PerformClick()

@@ -1,8 +1,8 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class GForm2
+Partial NotInheritable Class ImageScaleDialog
     Inherits System.Windows.Forms.Form
 
-    'Form overrides dispose to clean up the component list.
+    'Form 重写 Dispose，以清理组件列表。
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
@@ -14,37 +14,35 @@ Partial Class GForm2
         End Try
     End Sub
 
-    'Required by the Windows Form Designer
+    'Windows 窗体设计器所必需的
     Private components As System.ComponentModel.IContainer
 
-    'NOTE: The following procedure is required by the Windows Form Designer
-    'It can be modified using the Windows Form Designer.  
-    'Do not modify it using the code editor.
+    '注意: 以下过程是 Windows 窗体设计器所必需的
+    '可以使用 Windows 窗体设计器修改它。  
+    '不要使用代码编辑器修改它。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GForm2))
-        Me.RadioButtonPercentage = New System.Windows.Forms.RadioButton()
-        Me.RadioButtonAbsolute = New System.Windows.Forms.RadioButton()
-        Me.NumericUpDownPercentage = New System.Windows.Forms.NumericUpDown()
-        Me.CheckBoxAspect = New System.Windows.Forms.CheckBox()
-        Me.Label1 = New System.Windows.Forms.Label()
-        Me.Label2 = New System.Windows.Forms.Label()
-        Me.Label4 = New System.Windows.Forms.Label()
-        Me.NumericUpDownWidth = New System.Windows.Forms.NumericUpDown()
-        Me.NumericUpDownHeight = New System.Windows.Forms.NumericUpDown()
-        Me.Label5 = New System.Windows.Forms.Label()
-        Me.Label6 = New System.Windows.Forms.Label()
-        Me.Label7 = New System.Windows.Forms.Label()
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
-        Me.ComboBoxAnchor = New System.Windows.Forms.ComboBox()
-        Me.AnchorControl1 = New ToolbarPanel()
-        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.ButtonCancel = New System.Windows.Forms.Button()
-        Me.ButtonOK = New System.Windows.Forms.Button()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ImageScaleDialog))
+        Me.RadioButtonPercentage = New System.Windows.Forms.RadioButton
+        Me.RadioButtonAbsolute = New System.Windows.Forms.RadioButton
+        Me.NumericUpDownPercentage = New System.Windows.Forms.NumericUpDown
+        Me.CheckBoxAspect = New System.Windows.Forms.CheckBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.NumericUpDownWidth = New System.Windows.Forms.NumericUpDown
+        Me.NumericUpDownHeight = New System.Windows.Forms.NumericUpDown
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.ComboBoxResampling = New System.Windows.Forms.ComboBox
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.ButtonCancel = New System.Windows.Forms.Button
+        Me.ButtonOK = New System.Windows.Forms.Button
         CType(Me.NumericUpDownPercentage, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDownWidth, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDownHeight, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -119,30 +117,10 @@ Partial Class GForm2
         resources.ApplyResources(Me.Label7, "Label7")
         Me.Label7.Name = "Label7"
         '
-        'GroupBox1
-        '
-        Me.GroupBox1.Controls.Add(Me.ComboBoxAnchor)
-        Me.GroupBox1.Controls.Add(Me.AnchorControl1)
-        resources.ApplyResources(Me.GroupBox1, "GroupBox1")
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.TabStop = False
-        '
-        'ComboBoxAnchor
-        '
-        Me.ComboBoxAnchor.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxAnchor.FormattingEnabled = True
-        Me.ComboBoxAnchor.Items.AddRange(New Object() {resources.GetString("ComboBoxAnchor.Items"), resources.GetString("ComboBoxAnchor.Items1"), resources.GetString("ComboBoxAnchor.Items2"), resources.GetString("ComboBoxAnchor.Items3"), resources.GetString("ComboBoxAnchor.Items4"), resources.GetString("ComboBoxAnchor.Items5"), resources.GetString("ComboBoxAnchor.Items6"), resources.GetString("ComboBoxAnchor.Items7"), resources.GetString("ComboBoxAnchor.Items8")})
-        resources.ApplyResources(Me.ComboBoxAnchor, "ComboBoxAnchor")
-        Me.ComboBoxAnchor.Name = "ComboBoxAnchor"
-        '
-        'AnchorControl1
-        '
-        resources.ApplyResources(Me.AnchorControl1, "AnchorControl1")
-        Me.AnchorControl1.Name = "AnchorControl1"
-        Me.AnchorControl1.setAlignment(System.Drawing.ContentAlignment.MiddleCenter)
-        '
         'GroupBox2
         '
+        Me.GroupBox2.Controls.Add(Me.ComboBoxResampling)
+        Me.GroupBox2.Controls.Add(Me.Label9)
         Me.GroupBox2.Controls.Add(Me.RadioButtonPercentage)
         Me.GroupBox2.Controls.Add(Me.RadioButtonAbsolute)
         Me.GroupBox2.Controls.Add(Me.NumericUpDownPercentage)
@@ -159,6 +137,19 @@ Partial Class GForm2
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.TabStop = False
         '
+        'ComboBoxResampling
+        '
+        Me.ComboBoxResampling.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxResampling.FormattingEnabled = True
+        Me.ComboBoxResampling.Items.AddRange(New Object() {resources.GetString("ComboBoxResampling.Items"), resources.GetString("ComboBoxResampling.Items1"), resources.GetString("ComboBoxResampling.Items2"), resources.GetString("ComboBoxResampling.Items3")})
+        resources.ApplyResources(Me.ComboBoxResampling, "ComboBoxResampling")
+        Me.ComboBoxResampling.Name = "ComboBoxResampling"
+        '
+        'Label9
+        '
+        resources.ApplyResources(Me.Label9, "Label9")
+        Me.Label9.Name = "Label9"
+        '
         'ButtonCancel
         '
         resources.ApplyResources(Me.ButtonCancel, "ButtonCancel")
@@ -173,7 +164,7 @@ Partial Class GForm2
         Me.ButtonOK.Name = "ButtonOK"
         Me.ButtonOK.UseVisualStyleBackColor = True
         '
-        'GForm2
+        'ImageScaleDialog
         '
         Me.AcceptButton = Me.ButtonOK
         resources.ApplyResources(Me, "$this")
@@ -182,17 +173,15 @@ Partial Class GForm2
         Me.Controls.Add(Me.ButtonOK)
         Me.Controls.Add(Me.ButtonCancel)
         Me.Controls.Add(Me.GroupBox2)
-        Me.Controls.Add(Me.GroupBox1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "GForm2"
+        Me.Name = "ImageScaleDialog"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         CType(Me.NumericUpDownPercentage, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDownWidth, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDownHeight, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox2.ResumeLayout(False)
         Me.GroupBox2.PerformLayout()
         Me.ResumeLayout(False)
@@ -210,10 +199,9 @@ Partial Class GForm2
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents ButtonCancel As System.Windows.Forms.Button
     Friend WithEvents ButtonOK As System.Windows.Forms.Button
-    Friend WithEvents ComboBoxAnchor As System.Windows.Forms.ComboBox
-    Friend WithEvents AnchorControl1 As ToolbarPanel
+    Friend WithEvents ComboBoxResampling As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
 End Class

@@ -1,6 +1,6 @@
 Imports System.Drawing.Drawing2D
 
-Public Class GForm5
+Public Class ImageScaleDialog
     Private alignment As ContentAlignment = ContentAlignment.TopLeft
     ' The image's size, whose ratio the lock keeps, and the flag that stops the width and height
     ' handlers from answering each other's change.
@@ -22,7 +22,7 @@ Public Class GForm5
     ''' <summary>
     ''' Turning the lock on sets the height from the width at the image's ratio.
     ''' </summary>
-    Private Sub NumericUpDownSizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBoxAspect.CheckedChanged
+    Private Sub CheckBoxAspect_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBoxAspect.CheckedChanged
         If Me.CheckBoxAspect.Checked Then
             Me.NumericUpDownWidth_ValueChanged(sender, e)
         End If
@@ -55,9 +55,9 @@ Public Class GForm5
         Me.CheckBoxAspect.Enabled = Me.RadioButtonAbsolute.Checked
     End Sub
 
-    Public Function ResizeImage(ByVal image_0 As Image) As Image
+    Public Function ResizeImage(ByVal image As Image) As Image
         ' Calculate the new image size
-        Dim size As New Size(image_0.Width, image_0.Height)
+        Dim size As New Size(image.Width, image.Height)
         Dim max As Integer = 5000
         Dim resultBitmap As Bitmap
         Dim resultRect As Rectangle
@@ -98,7 +98,7 @@ Public Class GForm5
                 Exit Select
         End Select
 
-        resultGraphic.DrawImage(image_0, 0, 0, resultBitmap.Width, resultBitmap.Height)
+        resultGraphic.DrawImage(image, 0, 0, resultBitmap.Width, resultBitmap.Height)
         resultGraphic.Dispose()
         ' The caller owns the new bitmap and must dispose it.
         Return resultBitmap

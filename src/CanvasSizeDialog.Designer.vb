@@ -1,8 +1,8 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial NotInheritable Class GForm5
+Partial Class CanvasSizeDialog
     Inherits System.Windows.Forms.Form
 
-    'Form 重写 Dispose，以清理组件列表。
+    'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
@@ -14,35 +14,37 @@ Partial NotInheritable Class GForm5
         End Try
     End Sub
 
-    'Windows 窗体设计器所必需的
+    'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    '注意: 以下过程是 Windows 窗体设计器所必需的
-    '可以使用 Windows 窗体设计器修改它。  
-    '不要使用代码编辑器修改它。
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GForm5))
-        Me.RadioButtonPercentage = New System.Windows.Forms.RadioButton
-        Me.RadioButtonAbsolute = New System.Windows.Forms.RadioButton
-        Me.NumericUpDownPercentage = New System.Windows.Forms.NumericUpDown
-        Me.CheckBoxAspect = New System.Windows.Forms.CheckBox
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.Label2 = New System.Windows.Forms.Label
-        Me.Label4 = New System.Windows.Forms.Label
-        Me.NumericUpDownWidth = New System.Windows.Forms.NumericUpDown
-        Me.NumericUpDownHeight = New System.Windows.Forms.NumericUpDown
-        Me.Label5 = New System.Windows.Forms.Label
-        Me.Label6 = New System.Windows.Forms.Label
-        Me.Label7 = New System.Windows.Forms.Label
-        Me.GroupBox2 = New System.Windows.Forms.GroupBox
-        Me.ComboBoxResampling = New System.Windows.Forms.ComboBox
-        Me.Label9 = New System.Windows.Forms.Label
-        Me.ButtonCancel = New System.Windows.Forms.Button
-        Me.ButtonOK = New System.Windows.Forms.Button
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(CanvasSizeDialog))
+        Me.RadioButtonPercentage = New System.Windows.Forms.RadioButton()
+        Me.RadioButtonAbsolute = New System.Windows.Forms.RadioButton()
+        Me.NumericUpDownPercentage = New System.Windows.Forms.NumericUpDown()
+        Me.CheckBoxAspect = New System.Windows.Forms.CheckBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.NumericUpDownWidth = New System.Windows.Forms.NumericUpDown()
+        Me.NumericUpDownHeight = New System.Windows.Forms.NumericUpDown()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.ComboBoxAnchor = New System.Windows.Forms.ComboBox()
+        Me.AnchorControl1 = New ToolbarPanel()
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
+        Me.ButtonCancel = New System.Windows.Forms.Button()
+        Me.ButtonOK = New System.Windows.Forms.Button()
         CType(Me.NumericUpDownPercentage, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDownWidth, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumericUpDownHeight, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -117,10 +119,30 @@ Partial NotInheritable Class GForm5
         resources.ApplyResources(Me.Label7, "Label7")
         Me.Label7.Name = "Label7"
         '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.ComboBoxAnchor)
+        Me.GroupBox1.Controls.Add(Me.AnchorControl1)
+        resources.ApplyResources(Me.GroupBox1, "GroupBox1")
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.TabStop = False
+        '
+        'ComboBoxAnchor
+        '
+        Me.ComboBoxAnchor.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxAnchor.FormattingEnabled = True
+        Me.ComboBoxAnchor.Items.AddRange(New Object() {resources.GetString("ComboBoxAnchor.Items"), resources.GetString("ComboBoxAnchor.Items1"), resources.GetString("ComboBoxAnchor.Items2"), resources.GetString("ComboBoxAnchor.Items3"), resources.GetString("ComboBoxAnchor.Items4"), resources.GetString("ComboBoxAnchor.Items5"), resources.GetString("ComboBoxAnchor.Items6"), resources.GetString("ComboBoxAnchor.Items7"), resources.GetString("ComboBoxAnchor.Items8")})
+        resources.ApplyResources(Me.ComboBoxAnchor, "ComboBoxAnchor")
+        Me.ComboBoxAnchor.Name = "ComboBoxAnchor"
+        '
+        'AnchorControl1
+        '
+        resources.ApplyResources(Me.AnchorControl1, "AnchorControl1")
+        Me.AnchorControl1.Name = "AnchorControl1"
+        Me.AnchorControl1.setAlignment(System.Drawing.ContentAlignment.MiddleCenter)
+        '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.ComboBoxResampling)
-        Me.GroupBox2.Controls.Add(Me.Label9)
         Me.GroupBox2.Controls.Add(Me.RadioButtonPercentage)
         Me.GroupBox2.Controls.Add(Me.RadioButtonAbsolute)
         Me.GroupBox2.Controls.Add(Me.NumericUpDownPercentage)
@@ -137,19 +159,6 @@ Partial NotInheritable Class GForm5
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.TabStop = False
         '
-        'ComboBoxResampling
-        '
-        Me.ComboBoxResampling.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxResampling.FormattingEnabled = True
-        Me.ComboBoxResampling.Items.AddRange(New Object() {resources.GetString("ComboBoxResampling.Items"), resources.GetString("ComboBoxResampling.Items1"), resources.GetString("ComboBoxResampling.Items2"), resources.GetString("ComboBoxResampling.Items3")})
-        resources.ApplyResources(Me.ComboBoxResampling, "ComboBoxResampling")
-        Me.ComboBoxResampling.Name = "ComboBoxResampling"
-        '
-        'Label9
-        '
-        resources.ApplyResources(Me.Label9, "Label9")
-        Me.Label9.Name = "Label9"
-        '
         'ButtonCancel
         '
         resources.ApplyResources(Me.ButtonCancel, "ButtonCancel")
@@ -164,7 +173,7 @@ Partial NotInheritable Class GForm5
         Me.ButtonOK.Name = "ButtonOK"
         Me.ButtonOK.UseVisualStyleBackColor = True
         '
-        'GForm5
+        'CanvasSizeDialog
         '
         Me.AcceptButton = Me.ButtonOK
         resources.ApplyResources(Me, "$this")
@@ -173,15 +182,17 @@ Partial NotInheritable Class GForm5
         Me.Controls.Add(Me.ButtonOK)
         Me.Controls.Add(Me.ButtonCancel)
         Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.GroupBox1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "GForm5"
+        Me.Name = "CanvasSizeDialog"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         CType(Me.NumericUpDownPercentage, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDownWidth, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDownHeight, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox2.ResumeLayout(False)
         Me.GroupBox2.PerformLayout()
         Me.ResumeLayout(False)
@@ -199,9 +210,10 @@ Partial NotInheritable Class GForm5
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents ButtonCancel As System.Windows.Forms.Button
     Friend WithEvents ButtonOK As System.Windows.Forms.Button
-    Friend WithEvents ComboBoxResampling As System.Windows.Forms.ComboBox
-    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxAnchor As System.Windows.Forms.ComboBox
+    Friend WithEvents AnchorControl1 As ToolbarPanel
 End Class

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Resize dialog. Read the result with GetImage after the dialog closes with OK.
 ''' </summary>
-Public NotInheritable Class GForm2
+Public NotInheritable Class CanvasSizeDialog
     Public Sub New(image As Image)
         Me.InitializeComponent()
         Me.imageSize = image.Size
@@ -97,18 +97,18 @@ Public NotInheritable Class GForm2
         Me.UpdateAnchor()
     End Sub
 
-    Private Sub AnchorProperty_AnchorClicked(sender As Object, e As EventArgs) Handles AnchorControl1.AnchorChanged
+    Private Sub AnchorControl1_AnchorChanged(sender As Object, e As EventArgs) Handles AnchorControl1.AnchorChanged
         Me.alignment = AnchorControl1.getAlignment()
         Me.UpdateAnchor()
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAspect.CheckedChanged
+    Private Sub CheckBoxAspect_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxAspect.CheckedChanged
         If Me.CheckBoxAspect.Checked Then
-            Me.NumericUpDown1_ValueChanged(sender, e)
+            Me.NumericUpDownWidth_ValueChanged(sender, e)
         End If
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDownWidth.ValueChanged
+    Private Sub NumericUpDownWidth_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDownWidth.ValueChanged
         If Me.CheckBoxAspect.Checked AndAlso Not Me.aspectLocked Then
             Me.aspectLocked = True
             Me.NumericUpDownHeight.Value = Math.Min(Math.Round(Me.NumericUpDownWidth.Value * Me.imageSize.Height / Me.imageSize.Width), Me.NumericUpDownHeight.Maximum)
@@ -120,7 +120,7 @@ Public NotInheritable Class GForm2
     ''' The width and height handlers set each other at the image's ratio. The flag stops each
     ''' from answering the other's change, so a typed value is not rounded back.
     ''' </summary>
-    Private Sub NumericUpDown2_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDownHeight.ValueChanged
+    Private Sub NumericUpDownHeight_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDownHeight.ValueChanged
         If Me.CheckBoxAspect.Checked AndAlso Not Me.aspectLocked Then
             Me.aspectLocked = True
             Me.NumericUpDownWidth.Value = Math.Min(Math.Round(Me.NumericUpDownHeight.Value * Me.imageSize.Width / Me.imageSize.Height), Me.NumericUpDownWidth.Maximum)
