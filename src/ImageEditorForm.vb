@@ -36,7 +36,7 @@ Partial Public NotInheritable Class ImageEditorForm
 
         ' Called directly to fill in the size label. It later runs from ImageSizeChanged and after
         ' a resize, so it must not use sender or e.
-        Me.DrawToolCanvasSizeLabel(Nothing, Nothing)
+        Me.UpdateImageSizeLabel(Nothing, Nothing)
 
         Me.Icon = AppIcons.EditImageIcon
 
@@ -114,11 +114,11 @@ Partial Public NotInheritable Class ImageEditorForm
     End Sub
 
 
-    Private Sub DrawToolCanvasSizeLabel(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageEditControl1.ImageSizeChanged
+    Private Sub UpdateImageSizeLabel(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageEditControl1.ImageSizeChanged
         Me.ToolStripStatusLabelImageSize.Text = Me.ConverterSize.ConvertToString(Me.ImageEditControl1.ImageSize)
     End Sub
 
-    Private Sub ImageEditorForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolStrip1.KeyDown, ImageEditControl1.KeyDown, ToolStrip2.KeyDown
+    Private Sub ToolShortcut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolStrip1.KeyDown, ImageEditControl1.KeyDown, ToolStrip2.KeyDown
         ' Single-letter tool shortcuts apply only when no mouse button is held, no text is being
         ' typed into the image, and no modifier is down. This keeps letters typed as text and
         ' leaves Ctrl, Alt and Shift combinations to the menus.
@@ -180,7 +180,7 @@ Partial Public NotInheritable Class ImageEditorForm
         End Select
     End Sub
 
-    Private Sub ImageEditorForm_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ImageEditControl1.MouseMove
+    Private Sub ImageEditControl1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ImageEditControl1.MouseMove
         Dim strTrueMouseLocation As String = String.Empty
 
         ' While dragging over a selection with nonzero width and height, the label shows its
@@ -554,8 +554,8 @@ Partial Public NotInheritable Class ImageEditorForm
             End If
         Next
         ' Refreshes the location label for the new tool. This uses the Nothing-argument call that
-        ' ImageEditorForm_MouseMove allows.
-        Me.ImageEditorForm_MouseMove(Nothing, Nothing)
+        ' ImageEditControl1_MouseMove allows.
+        Me.ImageEditControl1_MouseMove(Nothing, Nothing)
     End Sub
 
 #End Region
@@ -735,7 +735,7 @@ Partial Public NotInheritable Class ImageEditorForm
         Me.ImageEditControl1.FlipHorizontal()
     End Sub
 
-    Private Sub MenuItemImageBlackWhite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+    Private Sub MenuItemEffectsBlackWhite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         MenuItemEffectsBlackWhite.Click
 
         Me.ImageEditControl1.ConvertToGrayscale()
@@ -758,7 +758,7 @@ Partial Public NotInheritable Class ImageEditorForm
             dlg.Dispose()
             img.Dispose()
             ' The size label is refreshed even when the dialog is cancelled.
-            Me.DrawToolCanvasSizeLabel(Nothing, Nothing)
+            Me.UpdateImageSizeLabel(Nothing, Nothing)
         Catch ex As Exception
             MessageBox.Show(ResourceStrings.GetStringResource08(), ResourceStrings.GetStringResource09(), MessageBoxButtons.OK)
         End Try
@@ -778,7 +778,7 @@ Partial Public NotInheritable Class ImageEditorForm
             End If
             dlg.Dispose()
             img.Dispose()
-            Me.DrawToolCanvasSizeLabel(Nothing, Nothing)
+            Me.UpdateImageSizeLabel(Nothing, Nothing)
         Catch ex As Exception
             MessageBox.Show(ResourceStrings.GetStringResource14(), ResourceStrings.GetStringResource15(), MessageBoxButtons.OK)
         End Try
