@@ -7,7 +7,7 @@ Imports System.Drawing.Imaging
 
 Partial Public NotInheritable Class ImageEditorForm
     <DllImport("user32", SetLastError:=True)> _
-    Public Shared Function BringWindowToTop(ByVal p0 As IntPtr) As IntPtr
+    Public Shared Function BringWindowToTop(ByVal hWnd As IntPtr) As IntPtr
     End Function
 
     Private Shared ms_bEditorFoundFail As Boolean = False
@@ -75,11 +75,11 @@ Partial Public NotInheritable Class ImageEditorForm
 
         ' The host wraps the zoom bar so it can sit in the status strip. The items are added after
         ' the designer labels, and the spring gap label pushes them to the right.
-        Dim tsch As New ToolStripControlHost(Me.ToolStripStatusZoomBar)
-        tsch.ToolTipText = ResourceStrings.GetStringResource24()
+        Dim zoomBarHost As New ToolStripControlHost(Me.ToolStripStatusZoomBar)
+        zoomBarHost.ToolTipText = ResourceStrings.GetStringResource24()
 
         Me.StatusStrip1.Items.Add(Me.ToolStripStatusButtonZoomOut)
-        Me.StatusStrip1.Items.Add(tsch)
+        Me.StatusStrip1.Items.Add(zoomBarHost)
         Me.StatusStrip1.Items.Add(Me.ToolStripStatusButtonZoomIn)
 
         Me.ToolStripStatusLabelZoom.Text = String.Format(ResourceStringReader.LookupString(517482053), Math.Round(Me.ImageEditControl1.Zoom * 100.0R))
@@ -181,7 +181,7 @@ Partial Public NotInheritable Class ImageEditorForm
     End Sub
 
     Private Sub ImageEditControl1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ImageEditControl1.MouseMove
-        Dim strTrueMouseLocation As String = String.Empty
+        Dim strLocation As String = String.Empty
 
         ' While dragging over a selection with nonzero width and height, the label shows its
         ' location and size. Otherwise it shows the cursor position. This method is also called
@@ -190,22 +190,22 @@ Partial Public NotInheritable Class ImageEditorForm
           Not Me.ImageEditControl1.SelectionRegion.Width = 0 AndAlso _
           Not Me.ImageEditControl1.SelectionRegion.Height = 0 Then
 
-            strTrueMouseLocation = String.Format(ResourceStringReader.LookupString(517482064), _
+            strLocation = String.Format(ResourceStringReader.LookupString(517482064), _
               Me.ConverterPoint.ConvertToString(Me.ImageEditControl1.SelectionRegion.Location), _
               Me.ImageEditControl1.SelectionRegion.Size.Width, _
               Me.ImageEditControl1.SelectionRegion.Size.Height)
 
         Else
-            strTrueMouseLocation = Me.ConverterPoint.ConvertToString(Me.ImageEditControl1.ImageCursorPosition)
+            strLocation = Me.ConverterPoint.ConvertToString(Me.ImageEditControl1.ImageCursorPosition)
 
         End If
 
 
         ' The label is rewritten and the strip repainted only when the text actually changes.
         ' Refresh paints at once instead of waiting for the mouse move to finish.
-        If Not Me.ToolStripStatusLabelLocation.Text = strTrueMouseLocation Then
+        If Not Me.ToolStripStatusLabelLocation.Text = strLocation Then
 
-            Me.ToolStripStatusLabelLocation.Text = strTrueMouseLocation
+            Me.ToolStripStatusLabelLocation.Text = strLocation
 
             Me.StatusStrip1.Refresh()
         End If
@@ -887,7 +887,7 @@ Partial Public NotInheritable Class ImageEditorForm
     ''' Guards the two-way link between the control's ZoomChanged event and the zoom bar's
     ''' ValueChanged event, so that each update does not trigger the other again.
     ''' </summary>
-    Private bDisableThese As Boolean = False
+    Private bSyncingZoom As Boolean = False
     Private Sub DrawZoomLevel(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageEditControl1.ZoomChanged
         ' The zoom is shown as a whole percentage, so zoom 1.25 gives 125.
         Me.ToolStripStatusLabelZoom.Text = String.Format(ResourceStringReader.LookupString(517482053), Math.Round(Me.ImageEditControl1.Zoom * 100.0R))
@@ -897,12 +897,12 @@ Partial Public NotInheritable Class ImageEditorForm
 
         ' The label text is always updated, but the bar is left alone while the bar itself is
         ' driving the change.
-        If Me.bDisableThese Then
+        If Me.bSyncingZoom Then
             Return
         End If
 
 
-        Me.bDisableThese = True
+        Me.bSyncingZoom = True
 
         ' The bar holds zoom times ten, so zoom 2.5 gives 25. Math.Round rounds halves to even, so
         ' zoom 0.25 gives 2, not 3.
@@ -910,7 +910,7 @@ Partial Public NotInheritable Class ImageEditorForm
 
         Me.ToolStripStatusZoomBar.Value = CInt(rounded)
 
-        Me.bDisableThese = False
+        Me.bSyncingZoom = False
 
     End Sub
 
@@ -931,14 +931,14 @@ Partial Public NotInheritable Class ImageEditorForm
     Private Sub ToolStripStatusZoomBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         ToolStripStatusZoomBar.ValueChanged
 
-        If Me.bDisableThese Then
+        If Me.bSyncingZoom Then
             Return
         End If
-        Me.bDisableThese = True
+        Me.bSyncingZoom = True
         ' The reverse mapping: bar value 25 gives zoom 2.5, and the bar's range of 1 to 100 allows
         ' zoom from 0.1 to 10. The flag stops the resulting ZoomChanged from writing the bar back.
         Me.ImageEditControl1.Zoom = Me.ToolStripStatusZoomBar.Value / 10.0R
-        Me.bDisableThese = False
+        Me.bSyncingZoom = False
 
     End Sub
 
