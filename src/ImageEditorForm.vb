@@ -750,8 +750,8 @@ Partial Public NotInheritable Class ImageEditorForm
             dlg = New ImageResizeDialog(img)
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim newImage As Image = dlg.ResizeImage(img)
-                ' The new image is disposed right after ReplaceImage. The working image from
-                ' GetImage is disposed whether or not the dialog was confirmed.
+                ' The new image is disposed right after SetImage. The working image from
+                ' CanvasImage is disposed whether or not the dialog was confirmed.
                 Me.ImageEditControl1.SetImage(newImage, False)
                 newImage.Dispose()
             End If
