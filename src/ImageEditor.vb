@@ -508,14 +508,14 @@ Partial Public NotInheritable Class ImageEditor
 
     Public Sub CopyAll()
         Dim controlImage As Image = CanvasImage
-        Dim bitmap2 As New Bitmap(controlImage.Width, controlImage.Height)
-        Dim graphics0 As Graphics = Graphics.FromImage(bitmap2)
+        Dim clipboardImage As New Bitmap(controlImage.Width, controlImage.Height)
+        Dim g As Graphics = Graphics.FromImage(clipboardImage)
         ' A white fill first, so transparent areas come out white on the clipboard. CanvasImage
-        ' returns a new image, so it is disposed here; bitmap2 stays with the clipboard.
-        graphics0.Clear(Color.White)
-        graphics0.DrawImage(controlImage, 0, 0)
-        My.Computer.Clipboard.SetImage(bitmap2)
-        graphics0.Dispose()
+        ' returns a new image, so it is disposed here; clipboardImage stays with the clipboard.
+        g.Clear(Color.White)
+        g.DrawImage(controlImage, 0, 0)
+        My.Computer.Clipboard.SetImage(clipboardImage)
+        g.Dispose()
         controlImage.Dispose()
     End Sub
 
@@ -679,16 +679,16 @@ Partial Public NotInheritable Class ImageEditor
         m_SelectionBounds = selectionBounds
 
         ' crop the image
-        Dim bitmap0 As New Bitmap(m_SelectionBounds.Width, m_SelectionBounds.Height)
-        Dim graphics0 As Graphics = Graphics.FromImage(bitmap0)
-        graphics0.DrawImage(m_Image, New Rectangle(0, 0, m_SelectionBounds.Width, m_SelectionBounds.Height), m_SelectionBounds, GraphicsUnit.Pixel)
-        graphics0.Dispose()
+        Dim croppedImage As New Bitmap(m_SelectionBounds.Width, m_SelectionBounds.Height)
+        Dim g As Graphics = Graphics.FromImage(croppedImage)
+        g.DrawImage(m_Image, New Rectangle(0, 0, m_SelectionBounds.Width, m_SelectionBounds.Height), m_SelectionBounds, GraphicsUnit.Pixel)
+        g.Dispose()
 
         ' save operation
         _undobuffer.Push(m_Image)
 
         ' update image
-        m_Image = bitmap0
+        m_Image = croppedImage
 
         ' deselect image
         m_SelectionBounds = Rectangle.Empty
@@ -855,33 +855,33 @@ Partial Public NotInheritable Class ImageEditor
             If Me.AutoScrollMinSize.Height = 0 Then lastCenterY = 0
 
             'get new canvas size
-            Dim lastSize As Size = New Size(CInt(m_Image.Width * m_Zoom + IMAGE_BORDER * 2), _
+            Dim newSize As Size = New Size(CInt(m_Image.Width * m_Zoom + IMAGE_BORDER * 2), _
                                             CInt(m_Image.Height * m_Zoom + IMAGE_BORDER * 2))
 
             ' new scroll position
             '    ( total width  * center point percent - half screen width,
             '      total height * center point percent - half screen height )
-            Dim lastPosition As Point = New Point(CInt(lastSize.Width * lastCenterX - Me.ClientSize.Width / 2), _
-                                                  CInt(lastSize.Height * lastCenterY - Me.ClientSize.Height / 2))
+            Dim newPosition As Point = New Point(CInt(newSize.Width * lastCenterX - Me.ClientSize.Width / 2), _
+                                                  CInt(newSize.Height * lastCenterY - Me.ClientSize.Height / 2))
 
             ' and make sure it's in bounds
             ' width
-            If lastPosition.X + Me.ClientSize.Width > lastSize.Width Then _
-              lastPosition.X = lastSize.Width - Me.ClientSize.Width
+            If newPosition.X + Me.ClientSize.Width > newSize.Width Then _
+              newPosition.X = newSize.Width - Me.ClientSize.Width
             ' height 
-            If lastPosition.Y + Me.ClientSize.Height > lastSize.Height Then _
-              lastPosition.Y = lastSize.Height - Me.ClientSize.Height
+            If newPosition.Y + Me.ClientSize.Height > newSize.Height Then _
+              newPosition.Y = newSize.Height - Me.ClientSize.Height
             ' minimum
-            If lastPosition.X < 0 Then lastPosition.X = 0
+            If newPosition.X < 0 Then newPosition.X = 0
             ' Clamping to the far edge comes first and to zero last. When the canvas is smaller
             ' than the client area, the position is therefore 0.
-            If lastPosition.Y < 0 Then lastPosition.Y = 0
+            If newPosition.Y < 0 Then newPosition.Y = 0
 
             ' assign
-            Me.AutoScrollMinSize = lastSize
+            Me.AutoScrollMinSize = newSize
             ' The new size must be set before the position, or the position is clamped to the old
             ' extent. At 0.5 of a new extent of 2000 with client 400, the position becomes 800.
-            Me.AutoScrollPosition = lastPosition
+            Me.AutoScrollPosition = newPosition
         End If
     End Sub
 
@@ -1133,38 +1133,38 @@ Partial Public NotInheritable Class ImageEditor
         Dim canvasRectangle As RectangleF = New RectangleF(8, 8, CSng(m_Image.Width * m_Zoom), CSng(m_Image.Height * m_Zoom))
 
         ' to int
-        Dim rect2 As Rectangle = Rectangle.Ceiling(canvasRectangle)
+        Dim canvasRect As Rectangle = Rectangle.Ceiling(canvasRectangle)
 
         ' top left
-        If Painter.NearHit(rect2.X - 3, rect2.Y - 3, p) Then
+        If Painter.NearHit(canvasRect.X - 3, canvasRect.Y - 3, p) Then
             hit = HitArea.CanvasResizeTopLeft
         End If
         ' top
-        If Painter.NearHit(rect2.X + rect2.Width \ 2, rect2.Y - 3, p) Then
+        If Painter.NearHit(canvasRect.X + canvasRect.Width \ 2, canvasRect.Y - 3, p) Then
             hit = HitArea.CanvasResizeTop
         End If
         ' top right
-        If Painter.NearHit(rect2.Right + 3, rect2.Y - 3, p) Then
+        If Painter.NearHit(canvasRect.Right + 3, canvasRect.Y - 3, p) Then
             hit = HitArea.CanvasResizeTopRight
         End If
         ' middle right
-        If Painter.NearHit(rect2.Right + 3, rect2.Y + rect2.Height \ 2, p) Then
+        If Painter.NearHit(canvasRect.Right + 3, canvasRect.Y + canvasRect.Height \ 2, p) Then
             hit = HitArea.CanvasResizeMiddleRight
         End If
         ' bottom right
-        If Painter.NearHit(rect2.Right + 3, rect2.Bottom + 3, p) Then
+        If Painter.NearHit(canvasRect.Right + 3, canvasRect.Bottom + 3, p) Then
             hit = HitArea.CanvasResizeBottomRight
         End If
         ' bottom
-        If Painter.NearHit(rect2.X + rect2.Width \ 2, rect2.Bottom + 3, p) Then
+        If Painter.NearHit(canvasRect.X + canvasRect.Width \ 2, canvasRect.Bottom + 3, p) Then
             hit = HitArea.CanvasResizeBottom
         End If
         ' bottom left
-        If Painter.NearHit(rect2.X - 3, rect2.Bottom + 3, p) Then
+        If Painter.NearHit(canvasRect.X - 3, canvasRect.Bottom + 3, p) Then
             hit = HitArea.CanvasResizeBottomLeft
         End If
         ' middle left
-        If Painter.NearHit(rect2.X - 3, rect2.Y + rect2.Height \ 2, p) Then
+        If Painter.NearHit(canvasRect.X - 3, canvasRect.Y + canvasRect.Height \ 2, p) Then
             hit = HitArea.CanvasResizeMiddleLeft
         End If
 
