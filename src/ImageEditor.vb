@@ -1130,7 +1130,7 @@ Partial Public NotInheritable Class ImageEditor
         End If
 
         ' canvas near hits
-        Dim canvasRectangle As RectangleF = New RectangleF(8, 8, CSng(m_Image.Width * m_Zoom), CSng(m_Image.Height * m_Zoom))
+        Dim canvasRectangle As RectangleF = New RectangleF(IMAGE_BORDER, IMAGE_BORDER, CSng(m_Image.Width * m_Zoom), CSng(m_Image.Height * m_Zoom))
 
         ' to int
         Dim canvasRect As Rectangle = Rectangle.Ceiling(canvasRectangle)
@@ -1297,7 +1297,7 @@ Partial Public NotInheritable Class ImageEditor
             Return
         End If
 
-        Dim imageRect As RectangleF = New RectangleF(8, 8, CSng(m_Image.Width * m_Zoom), CSng(m_Image.Height * m_Zoom))
+        Dim imageRect As RectangleF = New RectangleF(IMAGE_BORDER, IMAGE_BORDER, CSng(m_Image.Width * m_Zoom), CSng(m_Image.Height * m_Zoom))
         canvasRect = Rectangle.Ceiling(imageRect)
         Dim selectionRect As Rectangle = m_SelectionBounds
         Dim bufferImage As Image = Nothing
@@ -1474,17 +1474,17 @@ Partial Public NotInheritable Class ImageEditor
             ' The grid is drawn only above 400% zoom, with lines between pixels rather than around
             ' the outer edge. The running position is a Single, so fractional zooms do not drift.
             Dim gridPen As Pen = Pens.Black
-            Dim gridBottom As Integer = CInt(m_Image.Height * m_Zoom + 8)
-            Dim gridRight As Integer = CInt(m_Image.Width * m_Zoom + 8)
-            Dim gridPosition As Single = 8
+            Dim gridBottom As Integer = CInt(m_Image.Height * m_Zoom + IMAGE_BORDER)
+            Dim gridRight As Integer = CInt(m_Image.Width * m_Zoom + IMAGE_BORDER)
+            Dim gridPosition As Single = IMAGE_BORDER
             For x As Integer = 0 To m_Image.Width - 2
                 gridPosition = CSng(gridPosition + m_Zoom)
-                g.DrawLine(gridPen, CInt(gridPosition), 8, CInt(gridPosition), gridBottom)
+                g.DrawLine(gridPen, CInt(gridPosition), IMAGE_BORDER, CInt(gridPosition), gridBottom)
             Next
-            gridPosition = 8
+            gridPosition = IMAGE_BORDER
             For y As Integer = 0 To m_Image.Height - 2
                 gridPosition = CSng(gridPosition + m_Zoom)
-                g.DrawLine(gridPen, 8, CInt(gridPosition), gridRight, CInt(gridPosition))
+                g.DrawLine(gridPen, IMAGE_BORDER, CInt(gridPosition), gridRight, CInt(gridPosition))
             Next
         End If
 
@@ -1508,7 +1508,7 @@ Partial Public NotInheritable Class ImageEditor
 
         ' text marker
         If m_ToolMode = EditorTool.Text AndAlso Not (m_MarkerPoint = Point.Empty) Then
-            Dim markerPosition As Point = New Point(CInt(m_MarkerPoint.X * m_Zoom + 8), CInt(m_MarkerPoint.Y * m_Zoom + 8))
+            Dim markerPosition As Point = New Point(CInt(m_MarkerPoint.X * m_Zoom + IMAGE_BORDER), CInt(m_MarkerPoint.Y * m_Zoom + IMAGE_BORDER))
             Painter.DrawTextMarker(g, markerPosition.X, markerPosition.Y)
         End If
 
@@ -1567,8 +1567,8 @@ Partial Public NotInheritable Class ImageEditor
         ' Subtracts half a zoomed pixel before rounding, so a point maps to the image pixel it
         ' lies over instead of the nearest pixel edge. At zoom 4 with no scroll, control X 8 + 13
         ' gives (13 - 2) / 4 = 2.75, which becomes pixel 3.
-        Dim x As Integer = CInt((Me.AutoScrollPosition.X * -1 + p.X - 8 - m_Zoom * 0.5) / m_Zoom)
-        Dim result As Point = New Point(x, CInt((Me.AutoScrollPosition.Y * -1 + p.Y - 8 - m_Zoom * 0.5) / m_Zoom))
+        Dim x As Integer = CInt((Me.AutoScrollPosition.X * -1 + p.X - IMAGE_BORDER - m_Zoom * 0.5) / m_Zoom)
+        Dim result As Point = New Point(x, CInt((Me.AutoScrollPosition.Y * -1 + p.Y - IMAGE_BORDER - m_Zoom * 0.5) / m_Zoom))
         Return result
     End Function
 
@@ -1765,8 +1765,8 @@ Partial Public NotInheritable Class ImageEditor
             ' The caret rectangle is in unscrolled canvas coordinates. It starts 1.5 zoomed font
             ' heights above the marker and is then moved by the measured text offset up to
             ' m_TextPosition.
-            Dim caretPoint As Point = New Point(CInt(m_MarkerPoint.X * m_Zoom + 8), _
-                                                CInt(m_MarkerPoint.Y * m_Zoom + 8 - m_TextFontHeight * m_Zoom * 1.5))
+            Dim caretPoint As Point = New Point(CInt(m_MarkerPoint.X * m_Zoom + IMAGE_BORDER), _
+                                                CInt(m_MarkerPoint.Y * m_Zoom + IMAGE_BORDER - m_TextFontHeight * m_Zoom * 1.5))
             Dim caretOffset As PointF = Painter.MeasureCaretPosition(Nothing, m_sText, m_TextPosition, Me.Font, 0, 0, m_Antialias)
             caretPoint.Offset(CInt(Math.Round(caretOffset.X * m_Zoom)), CInt(Math.Round(caretOffset.Y * m_Zoom)))
             caret = New Rectangle(caretPoint.X, caretPoint.Y, 2, CInt(m_TextFontHeight * m_Zoom))
