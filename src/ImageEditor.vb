@@ -1568,8 +1568,7 @@ Partial Public NotInheritable Class ImageEditor
         ' lies over instead of the nearest pixel edge. At zoom 4 with no scroll, control X 8 + 13
         ' gives (13 - 2) / 4 = 2.75, which becomes pixel 3.
         Dim x As Integer = CInt((Me.AutoScrollPosition.X * -1 + p.X - IMAGE_BORDER - m_Zoom * 0.5) / m_Zoom)
-        Dim result As Point = New Point(x, CInt((Me.AutoScrollPosition.Y * -1 + p.Y - IMAGE_BORDER - m_Zoom * 0.5) / m_Zoom))
-        Return result
+        Return New Point(x, CInt((Me.AutoScrollPosition.Y * -1 + p.Y - IMAGE_BORDER - m_Zoom * 0.5) / m_Zoom))
     End Function
 
     ' true when more than one mouse button is down
