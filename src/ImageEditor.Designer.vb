@@ -39,7 +39,7 @@ Partial Class ImageEditor
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Window
-        Me.Name = "GControl2"
+        Me.Name = "ImageEditor"
         Me.ResumeLayout(False)
 
     End Sub
