@@ -421,7 +421,7 @@ Partial Public NotInheritable Class AeroGlassExtender
         ''' <summary>
         ''' Returns the system colour with the given GetSysColor index as a <see cref="Color"/>.
         ''' </summary>
-        Private Shared Function pb(ByVal index As Integer) As Color
+        Private Shared Function GetSystemColor(ByVal index As Integer) As Color
             Return ColorTranslator.FromWin32(GetSysColor(index))
         End Function
 
@@ -439,21 +439,21 @@ Partial Public NotInheritable Class AeroGlassExtender
                 Dim path As New GraphicsPath
                 ' This band uses the same geometry as the drag window's hit test; change both
                 ' together.
-                Dim bounds As Rectangle = e.ToolStrip.Items(0).Bounds
-                Dim bounds_new As Rectangle = _
-                    New Rectangle(bounds.X - 3,
+                Dim itemBounds As Rectangle = e.ToolStrip.Items(0).Bounds
+                Dim tabBounds As Rectangle = _
+                    New Rectangle(itemBounds.X - 3,
                                   0,
                                   e.ToolStrip.Items(e.ToolStrip.Items.Count - 1).Bounds.Right - e.ToolStrip.Items(0).Bounds.X + 6,
                                   e.ToolStrip.Height)
                 ' The 8-by-8 arcs round the top corners with a 4-pixel radius. The bottom line
                 ' sits 5 pixels below the strip, so the tab shape stays open at the bottom edge.
-                path.AddArc(bounds_new.Left, bounds_new.Top, 8, 8, 180, 90)
-                path.AddArc(bounds_new.Right - 8, bounds_new.Top, 8, 8, 270, 90)
-                path.AddLine(bounds_new.Right, bounds_new.Bottom + 5, bounds_new.X, bounds_new.Bottom + 5)
+                path.AddArc(tabBounds.Left, tabBounds.Top, 8, 8, 180, 90)
+                path.AddArc(tabBounds.Right - 8, tabBounds.Top, 8, 8, 270, 90)
+                path.AddLine(tabBounds.Right, tabBounds.Bottom + 5, tabBounds.X, tabBounds.Bottom + 5)
                 path.CloseFigure()
 
                 ' The base paints its background only inside the tab bounds.
-                MyBase.OnRenderToolStripBackground(New ToolStripRenderEventArgs(g, e.ToolStrip, bounds_new, e.BackColor))
+                MyBase.OnRenderToolStripBackground(New ToolStripRenderEventArgs(g, e.ToolStrip, tabBounds, e.BackColor))
 
                 Dim outerRegion As New Region(e.AffectedBounds)
                 outerRegion.Exclude(path)
@@ -469,18 +469,18 @@ Partial Public NotInheritable Class AeroGlassExtender
                     myPen.Color = System.Drawing.SystemColors.WindowFrame
                     If (Form.ActiveForm Is e.ToolStrip.FindForm()) Then
                         ' We draw the background according to the state of the form.
-                        Dim activeBrush As New SolidBrush(pb(27))
+                        Dim activeBrush As New SolidBrush(GetSystemColor(27))
                         g.FillRegion(activeBrush, outerRegion)
                         activeBrush.Dispose()
                     Else
-                        Dim inactiveBrush As New SolidBrush(pb(28))
+                        Dim inactiveBrush As New SolidBrush(GetSystemColor(28))
                         g.FillRegion(inactiveBrush, outerRegion)
                         inactiveBrush.Dispose()
                     End If
                     ' Two lines run from the left edge to the tab and from the tab to the right
                     ' edge, leaving the tab's bottom open.
-                    g.DrawLine(myPen, 0, bounds_new.Bottom - 1, bounds_new.X, bounds_new.Bottom - 1)
-                    g.DrawLine(myPen, bounds_new.Right, bounds_new.Bottom - 1, e.AffectedBounds.Right, bounds_new.Bottom - 1)
+                    g.DrawLine(myPen, 0, tabBounds.Bottom - 1, tabBounds.X, tabBounds.Bottom - 1)
+                    g.DrawLine(myPen, tabBounds.Right, tabBounds.Bottom - 1, e.AffectedBounds.Right, tabBounds.Bottom - 1)
                 End If
 
                 g.SmoothingMode = SmoothingMode.HighSpeed
