@@ -94,7 +94,7 @@ Partial Public NotInheritable Class AeroGlassExtender
                 ctrl = Me.m_Parent.Controls(i)
                 ' Every MenuStrip at Top 0 adds its height, so two 24-pixel strips give a 48-pixel
                 ' glass band.
-                If TypeOf ctrl Is MenuStrip AndAlso CType(ctrl, MenuStrip).Top = 0 Then
+                If TypeOf ctrl Is MenuStrip AndAlso ctrl.Top = 0 Then
                     menuHeight += ctrl.Height
                     CType(ctrl, MenuStrip).Renderer = New GlassMenuStripRenderer()
                     ' The old handle is released before the new one is subclassed, so only one
@@ -103,7 +103,7 @@ Partial Public NotInheritable Class AeroGlassExtender
                         Me.mDragWindow.ReleaseHandle()
                     End If
                     Me.mDragWindow = New MenuStripDragWindow(CType(ctrl, MenuStrip))
-                    Me.mDragWindow.AssignHandle(CType(ctrl, MenuStrip).Handle)
+                    Me.mDragWindow.AssignHandle(ctrl.Handle)
                 ElseIf ctrl.GetType() Is GetType(ToolStrip) AndAlso menuHeight > 0 Then
                     CType(ctrl, ToolStrip).Renderer = New VerticalGradientRenderer()
                 ElseIf ctrl.GetType() Is GetType(StatusStrip) Then
@@ -356,36 +356,31 @@ Partial Public NotInheritable Class AeroGlassExtender
             Get
                 ' The menu strip begin and end colours are equal, so the menu gradient paints as
                 ' one solid colour.
-                Return System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), _
-                CType(CType(252, Byte), Integer), CType(CType(254, Byte), Integer))
+                Return System.Drawing.Color.FromArgb(249, 252, 254)
             End Get
         End Property
 
         Public Overrides ReadOnly Property MenuStripGradientEnd() As System.Drawing.Color
             Get
-                Return System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(252, Byte), Integer), _
-                        CType(CType(254, Byte), Integer))
+                Return System.Drawing.Color.FromArgb(249, 252, 254)
             End Get
         End Property
 
         Public Overrides ReadOnly Property ToolStripGradientBegin() As System.Drawing.Color
             Get
-                Return System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(252, Byte), Integer), _
-                        CType(CType(254, Byte), Integer))
+                Return System.Drawing.Color.FromArgb(249, 252, 254)
             End Get
         End Property
 
         Public Overrides ReadOnly Property ToolStripGradientMiddle() As System.Drawing.Color
             Get
-                Return System.Drawing.Color.FromArgb(CType(CType(231, Byte), Integer), CType(CType(238, Byte), Integer), _
-                        CType(CType(248, Byte), Integer))
+                Return System.Drawing.Color.FromArgb(231, 238, 248)
             End Get
         End Property
 
         Public Overrides ReadOnly Property ToolStripGradientEnd() As System.Drawing.Color
             Get
-                Return System.Drawing.Color.FromArgb(CType(CType(220, Byte), Integer), CType(CType(231, Byte), Integer), _
-                        CType(CType(245, Byte), Integer))
+                Return System.Drawing.Color.FromArgb(220, 231, 245)
             End Get
         End Property
 
