@@ -34,16 +34,16 @@ Partial Public NotInheritable Class RegionSelectForm
     ''' Mouse down sets only Location. Width and height are filled in on mouse up and can be
     ''' negative until GetNormRect runs.
     ''' </summary>
-    Private ptMouse As Rectangle            'Stores the rectangle selected with the mouse
+    Private selectionRect As Rectangle            'Stores the rectangle selected with the mouse
     Private handleRect As WindowEnumerator.WindowEntry 'Stores the window under the mouse
     ''' <summary>
     ''' When True, OnPaint draws only the screenshot with no dimming, frames or tooltip.
     ''' </summary>
-    Private screenRect As Boolean             'Determines if the selection part should be skipped when painting
+    Private selectionFinished As Boolean             'Determines if the selection part should be skipped when painting
     Private myPen As Pen      'Pen for the selected rectangles
-    Private GreenBrush2 As Pen   'Pen for the window under the mouse
+    Private hoverPen As Pen   'Pen for the window under the mouse
     Private myBrush As Brush     'Brush for the area outside the selection
-    Private anchor As AnchorStyles  'Stores the current dock location which has the least interference
+    Private toolTipAnchor As AnchorStyles  'Stores the current dock location which has the least interference
     Private captureBox As Rectangle 'Contains the rectangle of the tooltip at the
     'current dock location.
     Private toolTipText As String     'toolTipText to be drawn on the tooltip
@@ -53,13 +53,13 @@ Partial Public NotInheritable Class RegionSelectForm
     ''' <summary>
     ''' Puts the magnifier caption at the top when True and at the bottom when False.
     ''' </summary>
-    Private fAPressed As Boolean
-    Private ptTop As Point        'Stores the point shown in the magnifier
+    Private captionOnTop As Boolean
+    Private magnifiedPoint As Point        'Stores the point shown in the magnifier
 
     ''' <param name="capturedImage">Image that has to be captured</param>
     ''' <remarks></remarks>
     Public Sub New(ByVal capturedImage As Image, ByVal winSorter As WindowEnumerator)
-        ' The other constructor has to create myPen and GreenBrush2, because their widths are set
+        ' The other constructor has to create myPen and hoverPen, because their widths are set
         ' right below.
         Me.New(capturedImage)
 
@@ -69,7 +69,7 @@ Partial Public NotInheritable Class RegionSelectForm
 
         Cursor = Cursors.Default
         Me.myPen.Width = 4
-        Me.GreenBrush2.Width = 4
+        Me.hoverPen.Width = 4
 
         'Loads the string in the memory from the resources
         toolTipText = ResourceStrings.GetStringResource04()
@@ -91,7 +91,7 @@ Partial Public NotInheritable Class RegionSelectForm
         Me.screenPict = capturedImage
         Me.rectList = New List(Of WindowEnumerator.WindowEntry)
         Me.myPen = New Pen(Color.Red)
-        Me.GreenBrush2 = New Pen(Color.LimeGreen)
+        Me.hoverPen = New Pen(Color.LimeGreen)
         ' Translucent black darkens the screen outside the selection.
         Me.myBrush = New SolidBrush(Color.FromArgb(100, Color.Black))
 
@@ -116,7 +116,7 @@ Partial Public NotInheritable Class RegionSelectForm
     ''' </summary>
     Public ReadOnly Property SelectionRectangle() As Rectangle
         Get
-            Return Me.ptMouse
+            Return Me.selectionRect
         End Get
     End Property
 
@@ -132,7 +132,7 @@ Partial Public NotInheritable Class RegionSelectForm
         ' 20 pixels on the left and 18 on top as OnPaint leaves them; the frame takes 10 on the
         ' right and at the bottom.
         Me.captureBox = New Rectangle(0, 0, Math.Max(titleSize.Width, textSize.Width) + 34, 18 + fntTitle.Height + 2 + textSize.Height + 12)
-        Me.anchor = AnchorStyles.Top
+        Me.toolTipAnchor = AnchorStyles.Top
         fntTitle.Dispose()
         fnt.Dispose()
     End Sub
@@ -149,10 +149,10 @@ Partial Public NotInheritable Class RegionSelectForm
     ''' so OnLostFocus firing during Close does not overwrite the result.
     ''' </summary>
     Private Sub UpdateSelection(ByVal accepted As Boolean)
-        If Me.screenRect Then Return
+        If Me.selectionFinished Then Return
 
         ' Set before Refresh, so the last paint shows only the screenshot.
-        Me.screenRect = True
+        Me.selectionFinished = True
         Me.Refresh()
         If accepted Then
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -181,23 +181,23 @@ Partial Public NotInheritable Class RegionSelectForm
         gr.DrawImageUnscaledAndClipped(screenPict, rc)
 
         'If the flag is set, then don't paint the selection part
-        If Me.screenRect Then Exit Sub
+        If Me.selectionFinished Then Exit Sub
 
         ' Calculate and fill the darker area outside the selection
         If Me.windowSorter Is Nothing Then
             'We are in the rectangle selection mode
-            If (Me.ptMouse.Width <> 0) AndAlso (Me.ptMouse.Height <> 0) Then
+            If (Me.selectionRect.Width <> 0) AndAlso (Me.selectionRect.Height <> 0) Then
 
                 ' The whole screen minus the selection. Only this part gets the dimming brush.
                 Dim boundRect As Region = _
                  New Region(rc)
-                ' Normalized because ptMouse can hold a negative width or height.
-                boundRect.Exclude(GetNormRect(Me.ptMouse))
+                ' Normalized because selectionRect can hold a negative width or height.
+                boundRect.Exclude(GetNormRect(Me.selectionRect))
                 gr.FillRegion(Me.myBrush, boundRect)
                 boundRect.Dispose()
 
                 'Draw only the bounding rectangle
-                gr.DrawRectangle(Me.myPen, GetNormRect(Me.ptMouse))
+                gr.DrawRectangle(Me.myPen, GetNormRect(Me.selectionRect))
             End If
 
             'Draw the magnifier when it has a size
@@ -206,7 +206,7 @@ Partial Public NotInheritable Class RegionSelectForm
                 Dim frame As Rectangle
                 Dim titleRect As Rectangle
 
-                If Me.fAPressed Then
+                If Me.captionOnTop Then
                     'The caption is at the top of the magnifier
                     frame = _
                      New Rectangle(Me.magRect.X, _
@@ -244,7 +244,7 @@ Partial Public NotInheritable Class RegionSelectForm
 
                 'This is used for magnifiying the selected part. Contains the
                 'source rectangle for the magnifier
-                Dim rectSrc As New RectangleF(CSng(ptTop.X - ((frame.Width / 2.0) / 10)), CSng(ptTop.Y - ((frame.Height / 2.0) / 10)), CSng(frame.Width / 10.0), CSng(frame.Height / 10.0))
+                Dim rectSrc As New RectangleF(CSng(magnifiedPoint.X - ((frame.Width / 2.0) / 10)), CSng(magnifiedPoint.Y - ((frame.Height / 2.0) / 10)), CSng(frame.Width / 10.0), CSng(frame.Height / 10.0))
 
                 ' The container restores the interpolation, smoothing and offset modes after the
                 ' zoomed image is drawn, so the rest of the paint keeps its normal settings.
@@ -256,7 +256,7 @@ Partial Public NotInheritable Class RegionSelectForm
                 ' those blocks from shifting by half a pixel.
                 gr.PixelOffsetMode = System.Drawing.Drawing2D.PixelOffsetMode.Half
 
-                ' The source is a tenth of the frame size and centered on ptTop, which gives a 10x
+                ' The source is a tenth of the frame size and centered on magnifiedPoint, which gives a 10x
                 ' zoom. A 141x126 frame shows a 14.1x12.6 pixel patch.
                 gr.DrawImage(Me.screenPict, _
                  frame, _
@@ -277,12 +277,12 @@ Partial Public NotInheritable Class RegionSelectForm
                 ' edge.
                 gr.DrawRectangle(Pens.DarkBlue, titleRect.X, titleRect.Y - 1, titleRect.Width, titleRect.Height + 2)
 
-                ' Shows ptTop as text, formatted for the current culture.
+                ' Shows magnifiedPoint as text, formatted for the current culture.
                 Dim converter As New PointConverter()
-                TextRenderer.DrawText(gr, converter.ConvertToString(Me.ptTop), Me.Font, titleRect, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+                TextRenderer.DrawText(gr, converter.ConvertToString(Me.magnifiedPoint), Me.Font, titleRect, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
 
                 'finally after everything is in place draw the center lines
-                If Me.fAPressed Then
+                If Me.captionOnTop Then
                     ' Rebuilt because the frame was shrunk above. The crosshair is measured on the
                     ' full image area.
                     frame = _
@@ -356,7 +356,7 @@ Partial Public NotInheritable Class RegionSelectForm
                 selectBounds.Inflate(2, 2)
                 ' Drawn after the selected frames, so the hover frame stays on top where they
                 ' overlap.
-                gr.DrawRectangle(Me.GreenBrush2, selectBounds)
+                gr.DrawRectangle(Me.hoverPen, selectBounds)
 
             End If
         End If
@@ -366,12 +366,12 @@ Partial Public NotInheritable Class RegionSelectForm
         ' Draw only when the string has some text
         If Not String.IsNullOrEmpty(toolTipText) Then
 
-            'Since anchor has been accounted for, draw it correctly by calculating elsewhere from
+            'Since toolTipAnchor has been accounted for, draw it correctly by calculating elsewhere from
             'TopLeft co-ordinates of the screen
             Dim rc2 As Rectangle = captureBox
             ' Top keeps the stored location, Right moves to the top-right corner, Bottom to the
             ' bottom-right and Left to the bottom-left.
-            Select Case (anchor)
+            Select Case (toolTipAnchor)
                 Case AnchorStyles.Top
                     Exit Select
                 Case AnchorStyles.Right
@@ -420,7 +420,7 @@ Partial Public NotInheritable Class RegionSelectForm
             ' Right click clears the selection in both modes.
             Me.rectList.Clear()
 
-            Me.ptMouse = Rectangle.Empty
+            Me.selectionRect = Rectangle.Empty
             UpdateSelection(False)
             Return
         End If
@@ -428,7 +428,7 @@ Partial Public NotInheritable Class RegionSelectForm
         'Check if we are in the rectangle selection mode
         If (Me.windowSorter Is Nothing) Then
             'Store the starting point of the rectangle
-            Me.ptMouse.Location = e.Location
+            Me.selectionRect.Location = e.Location
         End If
 
         ' Reached only for buttons other than the right button.
@@ -446,28 +446,28 @@ Partial Public NotInheritable Class RegionSelectForm
             ' While the left button is held the selection follows the mouse. OnPaint normalizes
             ' it.
             If e.Button = MouseButtons.Left Then
-                Me.ptMouse.Width = e.X - Me.ptMouse.X
-                Me.ptMouse.Height = e.Y - Me.ptMouse.Y
+                Me.selectionRect.Width = e.X - Me.selectionRect.X
+                Me.selectionRect.Height = e.Y - Me.selectionRect.Y
             End If
 
             ' The 150x150 magnifier shows the point under the mouse. It sits to the lower right
             ' of the mouse, or on the other side where the screen ends, with its caption on the
             ' side toward the mouse.
-            Me.ptTop = e.Location
+            Me.magnifiedPoint = e.Location
             Me.magRect = New Rectangle(e.X + 20, e.Y + 20, 150, 150)
             If Me.magRect.Right > Me.ClientSize.Width Then Me.magRect.X = e.X - 170
             If Me.magRect.Bottom > Me.ClientSize.Height Then Me.magRect.Y = e.Y - 170
-            Me.fAPressed = (Me.magRect.Y > e.Y)
+            Me.captionOnTop = (Me.magRect.Y > e.Y)
         End If
 
         ' The tooltip moves to the opposite corner when the mouse comes over it.
         Dim box As Rectangle = Me.captureBox
-        If Me.anchor = AnchorStyles.Bottom Then box.Location = New Point(Me.Width - box.Width, Me.Height - box.Height)
+        If Me.toolTipAnchor = AnchorStyles.Bottom Then box.Location = New Point(Me.Width - box.Width, Me.Height - box.Height)
         If box.Contains(e.Location) Then
-            If Me.anchor = AnchorStyles.Bottom Then
-                Me.anchor = AnchorStyles.Top
+            If Me.toolTipAnchor = AnchorStyles.Bottom Then
+                Me.toolTipAnchor = AnchorStyles.Top
             Else
-                Me.anchor = AnchorStyles.Bottom
+                Me.toolTipAnchor = AnchorStyles.Bottom
             End If
         End If
 
@@ -508,14 +508,14 @@ Partial Public NotInheritable Class RegionSelectForm
             'The below code is completely valid, because GetNormRect uses Math.Min etc and so
             'It works both when we go from left, top, bottomright or we start at the bottomRight
             'or anywhere else
-            Me.ptMouse.Width = e.X - Me.ptMouse.X
+            Me.selectionRect.Width = e.X - Me.selectionRect.X
             ' Mouse down at (300,200) and up at (100,50) gives a size of -200 by -150, which
             ' normalizes to (100,50,200,150).
-            Me.ptMouse.Height = e.Y - Me.ptMouse.Y
-            Me.ptMouse = GetNormRect(Me.ptMouse)
+            Me.selectionRect.Height = e.Y - Me.selectionRect.Y
+            Me.selectionRect = GetNormRect(Me.selectionRect)
 
             ' A click without a drag leaves zero width or height and counts as no selection.
-            If (Me.ptMouse.Width > 0) AndAlso (Me.ptMouse.Height > 0) Then
+            If (Me.selectionRect.Width > 0) AndAlso (Me.selectionRect.Height > 0) Then
                 UpdateSelection(True)
             Else
                 UpdateSelection(False)
@@ -541,7 +541,7 @@ Partial Public NotInheritable Class RegionSelectForm
             Me.rectList.Clear()
 
             ' Escape clears both modes and does not reach the base handler. Other keys do.
-            Me.ptMouse = Rectangle.Empty
+            Me.selectionRect = Rectangle.Empty
             UpdateSelection(False)
         Else
             MyBase.OnKeyUp(e)
@@ -566,8 +566,8 @@ Partial Public NotInheritable Class RegionSelectForm
 
             'GDI+ objects created in Forms are not dropped
             'so lets drop them
-            If (Not (Me.GreenBrush2 Is Nothing)) Then
-                Me.GreenBrush2.Dispose()
+            If (Not (Me.hoverPen Is Nothing)) Then
+                Me.hoverPen.Dispose()
             End If
 
             If (Not (Me.myPen Is Nothing)) Then
@@ -578,7 +578,7 @@ Partial Public NotInheritable Class RegionSelectForm
 
             'Reset everything
             Me.myBrush = Nothing
-            Me.GreenBrush2 = Nothing
+            Me.hoverPen = Nothing
             Me.myPen = Nothing
         End Try
     End Sub
