@@ -11,8 +11,8 @@ Partial Public NotInheritable Class frmSelectAWindow
 
             MyBase.Dispose(disposing)
 
-            If windowSelectPen IsNot Nothing Then
-                windowSelectPen.Dispose()
+            If hoverPen IsNot Nothing Then
+                hoverPen.Dispose()
             End If
 
             If windowPen IsNot Nothing Then
@@ -24,7 +24,7 @@ Partial Public NotInheritable Class frmSelectAWindow
             End If
 
             background = Nothing
-            windowSelectPen = Nothing
+            hoverPen = Nothing
             windowPen = Nothing
         End Try
     End Sub

@@ -2,12 +2,12 @@ Public Class frmSelectAWindow
 
     Private screenshot As Image
     Private confirmed As Boolean
-    Private wind As WindowEnumerator
+    Private screenWindows As WindowEnumerator
     Private listWindows As List(Of WindowEnumerator.WindowEntry)
     Private selectionRect As Rectangle
 
-    Private windowSelected As WindowEnumerator.WindowEntry
-    Private windowSelectPen As Pen
+    Private hoverWindow As WindowEnumerator.WindowEntry
+    Private hoverPen As Pen
     Private windowPen As Pen
     Private background As Brush
 
@@ -25,17 +25,17 @@ Public Class frmSelectAWindow
     ''' </summary>
     Private Const DEFAULTCROSSWIDTH As Integer = 15
     Private Const CONTRAST As Integer = 10
-    Private Const MARGIN_Renamed As Integer = 10
+    Private Const TEXT_MARGIN As Integer = 10
 
     Public Declare Function BringWindowToTop Lib "user32" (ByVal hWnd As IntPtr) As IntPtr
 
     Public Sub New(ByVal img As Image, ByVal windows As WindowEnumerator)
         MyClass.New(img)
-        wind = windows
+        screenWindows = windows
         Cursor = Cursors.Default
-        ' windowPen and windowSelectPen must already exist at this point.
+        ' windowPen and hoverPen must already exist at this point.
         windowPen.Width = 4
-        windowSelectPen.Width = 4
+        hoverPen.Width = 4
         helpTextBeforeCursor = Values.HelpTextBeforeCursor()
         helpText = Values.HelpText()
 
@@ -65,7 +65,7 @@ Public Class frmSelectAWindow
             Return
         End If
 
-        If wind Is Nothing Then
+        If screenWindows Is Nothing Then
             ' The rectangle is normalized before use because its size may be negative.
             If selectionRect.Width <> 0 AndAlso selectionRect.Height <> 0 Then
                 Dim screenRegion As New Region(screenRect) 'blocks whole screen, excludes the selectionrect later on
@@ -139,8 +139,8 @@ Public Class frmSelectAWindow
                 screenRegion.Exclude(rectClient)
             Next
 
-            If windowSelected IsNot Nothing Then
-                Dim rectClient As Rectangle = MyBase.RectangleToClient(windowSelected.GetScreenRectangle())
+            If hoverWindow IsNot Nothing Then
+                Dim rectClient As Rectangle = MyBase.RectangleToClient(hoverWindow.GetScreenRectangle())
                 screenRegion.Exclude(rectClient)
             End If
 
@@ -156,10 +156,10 @@ Public Class frmSelectAWindow
             Next
 
             ' Drawn last, so the hover outline sits over picked outlines.
-            If Not (windowSelected Is Nothing) Then
-                Dim rectClient As Rectangle = MyBase.RectangleToClient(windowSelected.GetScreenRectangle())
+            If Not (hoverWindow Is Nothing) Then
+                Dim rectClient As Rectangle = MyBase.RectangleToClient(hoverWindow.GetScreenRectangle())
                 rectClient.Inflate(2, 2)
-                e.Graphics.DrawRectangle(windowSelectPen, rectClient)
+                e.Graphics.DrawRectangle(hoverPen, rectClient)
             End If
         End If
 
@@ -181,9 +181,9 @@ Public Class frmSelectAWindow
             Dim bigBold As Font = New Font(Me.Font.Name, 12, FontStyle.Bold)
             Dim smallReg As Font = New Font(Me.Font.Name, 12, FontStyle.Regular)
             helpRect.Width = helpRect.Width - 24
-            helpRect.X = helpRect.X + MARGIN_Renamed * 2
+            helpRect.X = helpRect.X + TEXT_MARGIN * 2
             helpRect.Y = helpRect.Y + 18
-            helpRect.Height = helpRect.Height - MARGIN_Renamed * 2
+            helpRect.Height = helpRect.Height - TEXT_MARGIN * 2
             e.Graphics.DrawString(helpText, bigBold, Brushes.Black, helpRect)
 
             ' The second text starts one bold line plus 2 px below the first.
@@ -208,7 +208,7 @@ Public Class frmSelectAWindow
         screenshot = img
         listWindows = New List(Of WindowEnumerator.WindowEntry)
         windowPen = New Pen(Color.Red)
-        windowSelectPen = New Pen(Color.LimeGreen)
+        hoverPen = New Pen(Color.LimeGreen)
         ' Translucent black darkens what is not picked.
         background = New SolidBrush(Color.FromArgb(100, Color.Black))
         ' At the virtual screen's corner, so that the screenshot lines up with the screen.
@@ -230,16 +230,16 @@ Public Class frmSelectAWindow
         Dim smallReg As Font = New Font(Me.Font.Name, 12, FontStyle.Regular)
         Dim helpSize As Size = TextRenderer.MeasureText(helpText, bigBold)
         Dim beforeCursorSize As Size = TextRenderer.MeasureText(helpTextBeforeCursor, smallReg)
-        helpTextRectangle = New Rectangle(0, 0, Math.Max(helpSize.Width, beforeCursorSize.Width) + MARGIN_Renamed * 2 + 14, 18 + bigBold.Height + 2 + beforeCursorSize.Height + MARGIN_Renamed + 2)
+        helpTextRectangle = New Rectangle(0, 0, Math.Max(helpSize.Width, beforeCursorSize.Width) + TEXT_MARGIN * 2 + 14, 18 + bigBold.Height + 2 + beforeCursorSize.Height + TEXT_MARGIN + 2)
         helpTextAnchor = AnchorStyles.Top
         bigBold.Dispose()
         smallReg.Dispose()
     End Sub
 
     Protected Overrides Sub OnMouseMove(ByVal mea As MouseEventArgs)
-        If wind IsNot Nothing Then
+        If screenWindows IsNot Nothing Then
             ' The window under the mouse gets the hover outline.
-            windowSelected = wind.FindBestRectInList(PointToScreen(mea.Location))
+            hoverWindow = screenWindows.FindBestRectInList(PointToScreen(mea.Location))
         End If
 
         ' The help box moves to the opposite corner when the mouse comes over it.
@@ -263,7 +263,7 @@ Public Class frmSelectAWindow
             selectionRect = Rectangle.Empty
             FinishSelection(False)
         Else
-            If wind Is Nothing Then
+            If screenWindows Is Nothing Then
                 ' The press point is the anchor. The size is set on release.
                 selectionRect.Location = mea.Location
             End If
@@ -272,9 +272,9 @@ Public Class frmSelectAWindow
     End Sub
 
     Protected Overrides Sub OnMouseUp(ByVal mea As MouseEventArgs)
-        If wind IsNot Nothing Then
+        If screenWindows IsNot Nothing Then
             ' FindBestRectInList takes screen coordinates.
-            Dim window As WindowEnumerator.WindowEntry = wind.FindBestRectInList(PointToScreen(mea.Location))
+            Dim window As WindowEnumerator.WindowEntry = screenWindows.FindBestRectInList(PointToScreen(mea.Location))
             If window IsNot Nothing Then
                 ' Clicking an already picked window removes it only while Ctrl is held. Without
                 ' Ctrl it stays picked and the selection finishes.
@@ -373,7 +373,7 @@ Public Class frmSelectAWindow
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         Dim brush As Brush = New SolidBrush(Color.FromArgb(240, 248, 255))
         Dim pen As Pen = New Pen(Color.FromArgb(98, 98, 128), 4)
-        Dim brush2 As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(rect, Color.FromArgb(110, 110, 139), Color.FromArgb(126, 126, 155), System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
+        Dim frameBrush As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(rect, Color.FromArgb(110, 110, 139), Color.FromArgb(126, 126, 155), System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
         ' Insetting by 2 keeps half of the 4-px pen inside rect.
         rect.Inflate(-2, -2)
         Dim outerPath As New Drawing2D.GraphicsPath
@@ -395,13 +395,13 @@ Public Class frmSelectAWindow
         frameRegion.Exclude(innerPath)
 
         If fillInner Then g.FillPath(brush, innerPath)
-        g.FillRegion(brush2, frameRegion)
+        g.FillRegion(frameBrush, frameRegion)
         g.DrawPath(pen, outerPath)
         g.DrawPath(pen, innerPath)
 
         brush.Dispose()
         pen.Dispose()
-        brush2.Dispose()
+        frameBrush.Dispose()
         frameRegion.Dispose()
         innerPath.Dispose()
         outerPath.Dispose()
