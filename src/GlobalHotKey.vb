@@ -77,7 +77,7 @@ Public NotInheritable Class GlobalHotKey
         Inherits Control
 
 #Region "Fields"
-        Private ps As GlobalHotKey
+        Private owner As GlobalHotKey
 #End Region ' Fields 
 
 #Region "Native Methods"
@@ -94,7 +94,7 @@ Public NotInheritable Class GlobalHotKey
 
 #Region "Constructor"
 
-        Public Sub New(ByVal ps As GlobalHotKey, ByVal key As Keys)
+        Public Sub New(ByVal owner As GlobalHotKey, ByVal key As Keys)
             ' The control constructor is not
             ' a problem as we are doing a
             ' raw window of our base class
@@ -103,7 +103,7 @@ Public NotInheritable Class GlobalHotKey
             ' other child's controls, etc.
 
             ' Assign the wrapped parent
-            Me.ps = ps
+            Me.owner = owner
 
             ' Now we have to extract the
             ' shortcut key's information and
@@ -150,7 +150,7 @@ Public NotInheritable Class GlobalHotKey
                 ' WM_HOTKEY is consumed here and not passed to the base.
                 Case 786 ' WM_HOTKEY
                     ' User has pressed the shortcut key.
-                    ps.OnHotKeyPressed()
+                    owner.OnHotKeyPressed()
                 Case Else
                     MyBase.WndProc(m)
             End Select
