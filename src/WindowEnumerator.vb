@@ -41,7 +41,7 @@ Partial Public NotInheritable Class WindowEnumerator
     ''' Nonzero when the window has the visible style, even if other windows cover it completely.
     ''' </summary>
     <DllImport("user32.dll")> _
-    Private Shared Function IsWindowVisible(ByVal hWndParent As IntPtr) _
+    Private Shared Function IsWindowVisible(ByVal hWnd As IntPtr) _
     As Integer
 
     End Function
