@@ -51,7 +51,7 @@ Partial Public NotInheritable Class ToolbarPanel
         MyBase.New()
 
         ' The following code initializes the button control appearance,
-        'to be same as the Capture control bar (Fix Issue 18).
+        'to be same as the Capture control bar.
         Me.ibuttonClick = ResourceStrings.GetBitmapResource02()
         ' All button images are loaded before InitializeComponent and InitializeButtons run.
         Me.irectSel = ResourceStrings.GetBitmapResource08()
@@ -66,7 +66,7 @@ Partial Public NotInheritable Class ToolbarPanel
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        ' The following code is to load the buttons - Fix Issue 18 Part 2
+        ' The following code is to load the buttons
         InitializeButtons()
 
     End Sub
