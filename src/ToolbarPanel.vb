@@ -29,16 +29,16 @@ Partial Public NotInheritable Class ToolbarPanel
     Friend WithEvents Button9 As System.Windows.Forms.Button
 
     Private buttonAlign As ContentAlignment = ContentAlignment.MiddleCenter
-    Private ibuttonClick As System.Drawing.Image
-    Private irectSel As System.Drawing.Image
-    Private iwindowSel As System.Drawing.Image
-    Private idrawFree As System.Drawing.Image
-    Private iline As System.Drawing.Image
-    Private irect As System.Drawing.Image
-    Private iarrow As System.Drawing.Image
-    Private ihighlighter As System.Drawing.Image
-    Private iellipse As System.Drawing.Image
-    Private buttonClickHandler As ClickHandler
+    Private imageCenter As System.Drawing.Image
+    Private imageUpLeft As System.Drawing.Image
+    Private imageUp As System.Drawing.Image
+    Private imageUpRight As System.Drawing.Image
+    Private imageLeft As System.Drawing.Image
+    Private imageRight As System.Drawing.Image
+    Private imageDownLeft As System.Drawing.Image
+    Private imageDown As System.Drawing.Image
+    Private imageDownRight As System.Drawing.Image
+    Private anchorChangedHandler As ClickHandler
 #End Region
 
     ''' <summary>
@@ -52,16 +52,16 @@ Partial Public NotInheritable Class ToolbarPanel
 
         ' The following code initializes the button control appearance,
         'to be same as the Capture control bar.
-        Me.ibuttonClick = ResourceStrings.GetBitmapResource02()
+        Me.imageCenter = ResourceStrings.GetBitmapResource02()
         ' All button images are loaded before InitializeComponent and InitializeButtons run.
-        Me.irectSel = ResourceStrings.GetBitmapResource08()
-        Me.iwindowSel = ResourceStrings.GetBitmapResource10()
-        Me.idrawFree = ResourceStrings.GetBitmapResource07()
-        Me.iline = ResourceStrings.GetBitmapResource05()
-        Me.irect = ResourceStrings.GetBitmapResource03()
-        Me.iarrow = ResourceStrings.GetBitmapResource04()
-        Me.ihighlighter = ResourceStrings.GetBitmapResource06()
-        Me.iellipse = ResourceStrings.GetBitmapResource09()
+        Me.imageUpLeft = ResourceStrings.GetBitmapResource08()
+        Me.imageUp = ResourceStrings.GetBitmapResource10()
+        Me.imageUpRight = ResourceStrings.GetBitmapResource07()
+        Me.imageLeft = ResourceStrings.GetBitmapResource05()
+        Me.imageRight = ResourceStrings.GetBitmapResource03()
+        Me.imageDownLeft = ResourceStrings.GetBitmapResource04()
+        Me.imageDown = ResourceStrings.GetBitmapResource06()
+        Me.imageDownRight = ResourceStrings.GetBitmapResource09()
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -81,14 +81,14 @@ Partial Public NotInheritable Class ToolbarPanel
     ''' </summary>
     Public Custom Event AnchorChanged As ClickHandler
         AddHandler(ByVal value As ClickHandler)
-            Me.buttonClickHandler = CType([Delegate].Combine(Me.buttonClickHandler, value), ClickHandler)
+            Me.anchorChangedHandler = CType([Delegate].Combine(Me.anchorChangedHandler, value), ClickHandler)
         End AddHandler
         RemoveHandler(ByVal value As ClickHandler)
-            Me.buttonClickHandler = CType([Delegate].Remove(Me.buttonClickHandler, value), ClickHandler)
+            Me.anchorChangedHandler = CType([Delegate].Remove(Me.anchorChangedHandler, value), ClickHandler)
         End RemoveHandler
         RaiseEvent(ByVal sender As Object, ByVal e As EventArgs)
-            If Me.buttonClickHandler IsNot Nothing Then
-                Me.buttonClickHandler.Invoke(sender, e)
+            If Me.anchorChangedHandler IsNot Nothing Then
+                Me.anchorChangedHandler.Invoke(sender, e)
             End If
         End RaiseEvent
     End Event
@@ -98,13 +98,13 @@ Partial Public NotInheritable Class ToolbarPanel
     End Function
 
     ''' <summary>
-    ''' Shows ibuttonClick on the button of the current alignment and, on each of its neighbours,
+    ''' Shows imageCenter on the button of the current alignment and, on each of its neighbours,
     ''' the image of the direction from it (the eight images in row order around the middle);
     ''' buttons further away show none.
     ''' </summary>
     Private Sub InitializeButtons()
         Dim buttons() As Button = Me.GetButtons()
-        Dim directions() As Image = {Me.irectSel, Me.iwindowSel, Me.idrawFree, Me.iline, Me.ibuttonClick, Me.irect, Me.iarrow, Me.ihighlighter, Me.iellipse}
+        Dim directions() As Image = {Me.imageUpLeft, Me.imageUp, Me.imageUpRight, Me.imageLeft, Me.imageCenter, Me.imageRight, Me.imageDownLeft, Me.imageDown, Me.imageDownRight}
         Dim selected As Integer = Array.IndexOf(ButtonAlignments, Me.buttonAlign)
         For i As Integer = 0 To 8
             Dim rowOffset As Integer = i \ 3 - selected \ 3
