@@ -38,7 +38,7 @@ Public NotInheritable Class FontFormatToolbar
 
     End Sub
 
-    Private Sub FontChanged()
+    Private Sub ApplyFont()
         If mbBusy Then
             Exit Sub
         End If
@@ -70,32 +70,32 @@ Public NotInheritable Class FontFormatToolbar
     End Sub
 
     Public Function GetFontComboBoxes() As ComboBox()
-        Dim ICBRes(1) As ComboBox
+        Dim comboBoxes(1) As ComboBox
 
-        ICBRes(0) = ToolStripFontCombo1.ComboBox
-        ICBRes(1) = ToolStripFontSizeCombo1.ComboBox
+        comboBoxes(0) = ToolStripFontCombo1.ComboBox
+        comboBoxes(1) = ToolStripFontSizeCombo1.ComboBox
 
-        Return ICBRes
+        Return comboBoxes
     End Function
 
     Private Sub ToolStripFontCombo1_SelectedFontChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripFontCombo1.SelectedFontChanged
-        FontChanged()
+        ApplyFont()
     End Sub
 
     Private Sub ToolStripFontSizeCombo1_SelectedFontSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripFontSizeCombo1.SelectedFontSizeChanged
-        FontChanged()
+        ApplyFont()
     End Sub
 
     Private Sub ToolStripButtonItalics_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonItalics.Click
-        Me.FontChanged()
+        Me.ApplyFont()
     End Sub
 
     Private Sub ToolStripButtonUnderline_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonUnderline.Click
-        Me.FontChanged()
+        Me.ApplyFont()
     End Sub
 
     Private Sub ToolStripButtonBold_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonBold.Click
-        Me.FontChanged()
+        Me.ApplyFont()
     End Sub
 
     Private Sub CheckBoxAntiAlias_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxAntiAlias.CheckedChanged
