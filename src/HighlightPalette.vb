@@ -1,10 +1,10 @@
 Public NotInheritable Class HighlightPalette
 
-  Private Shared _DarkGreen As Color
-  Private Shared _DarkSelected As Color
-  Private Shared _LightSelected As Color
+  Private Shared _HighlightLight As Color
+  Private Shared _HighlightLighter As Color
+  Private Shared _HighlightLightest As Color
   Private Shared _ButtonShadow As Color
-  Private Shared _Inicialized As Boolean = False
+  Private Shared _Initialized As Boolean = False
 
   ''' <summary>
   ''' Fills the shared colors on first use only, so later system color changes are not picked up.
@@ -13,16 +13,16 @@ Public NotInheritable Class HighlightPalette
   Private Shared Sub SetInitialize()
 
     System.Threading.Thread.BeginCriticalRegion()
-    If _Inicialized Then
+    If _Initialized Then
       System.Threading.Thread.EndCriticalRegion()
       Exit Sub
     Else
-      _Inicialized = True
+      _Initialized = True
     End If
 
-    _DarkSelected = ControlPaint.Light(SystemColors.Highlight, 1.6)
-    _DarkGreen = ControlPaint.Light(SystemColors.Highlight, 1.3)
-    _LightSelected = ControlPaint.Light(SystemColors.Highlight, 1.1)
+    _HighlightLighter = ControlPaint.Light(SystemColors.Highlight, 1.6)
+    _HighlightLight = ControlPaint.Light(SystemColors.Highlight, 1.3)
+    _HighlightLightest = ControlPaint.Light(SystemColors.Highlight, 1.1)
     _ButtonShadow = SystemColors.ButtonShadow
     System.Threading.Thread.EndCriticalRegion()
 
@@ -39,17 +39,17 @@ Public NotInheritable Class HighlightPalette
   ''' </summary>
   Public Shared Function GetHighlightLight() As Color
     SetInitialize()
-    Return _DarkGreen
+    Return _HighlightLight
   End Function
 
   Public Shared Function GetHighlightLighter() As Color
     SetInitialize()
-    Return _DarkSelected
+    Return _HighlightLighter
   End Function
 
   Public Shared Function GetHighlightLightest() As Color
     SetInitialize()
-    Return _LightSelected
+    Return _HighlightLightest
   End Function
 
 End Class
