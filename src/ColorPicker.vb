@@ -12,8 +12,8 @@ Public NotInheritable Class ColorPicker
   Inherits Control
 
   Private _ForeRegion As Region
-  Private _ForeRegionInvalidate As Region
   Private _BackRegion As Region
+  Private _ResetRegion As Region
   Private _SwapRegion As Region
 
   Private _ForeColor As Color = Color.Black
@@ -21,8 +21,8 @@ Public NotInheritable Class ColorPicker
   Private _ColorDialog As ColorDialog
 
   Private WithEvents m_DropDown As ColorPickerDropDown
-  Private _ForeImage As Image = ResourceStrings.GetBitmapResource11()
-  Private _BackImage As Image = ResourceStrings.GetBitmapResource12()
+  Private _ResetImage As Image = ResourceStrings.GetBitmapResource11()
+  Private _SwapImage As Image = ResourceStrings.GetBitmapResource12()
 
   Public Event ColorChanged(ByVal sender As Object, ByVal e As EventArgs)
 
@@ -35,12 +35,12 @@ Public NotInheritable Class ColorPicker
     Me._ForeRegion = New Region(New Rectangle(0, 0, 28, 28))
     ' The background swatch is offset 16 pixels under the foreground one. After the Exclude below,
     ' a click in the overlap hits only the foreground.
-    Me._ForeRegionInvalidate = New Region(New Rectangle(16, 16, 28, 28))
+    Me._BackRegion = New Region(New Rectangle(16, 16, 28, 28))
     ' The swap area (top right) and reset area (bottom left) are where OnPaint draws the two
     ' images.
     Me._SwapRegion = New Region(New Rectangle(28, 0, 16, 16))
-    Me._BackRegion = New Region(New Rectangle(0, 28, 16, 16))
-    Me._ForeRegionInvalidate.Exclude(Me._ForeRegion)
+    Me._ResetRegion = New Region(New Rectangle(0, 28, 16, 16))
+    Me._BackRegion.Exclude(Me._ForeRegion)
 
     ' Minimum, current and maximum sizes are equal, which pins the control to the hard-coded
     ' rectangles. A 28 pixel swatch at offset 16 ends at pixel 44.
@@ -66,27 +66,27 @@ Public NotInheritable Class ColorPicker
     Dim g As Graphics = e.Graphics
 
     Dim _ForeRectangle As New Rectangle(0, 0, 28, 28)
-    Dim _ForeRectangleInvalidate As New Rectangle(16, 16, 28, 28)
+    Dim _BackRectangle As New Rectangle(16, 16, 28, 28)
 
-    If (Not Me._ForeImage Is Nothing) Then g.DrawImage(Me._ForeImage, 0, 29)
-    If (Not Me._BackImage Is Nothing) Then g.DrawImage(Me._BackImage, 29, 0)
+    If (Not Me._ResetImage Is Nothing) Then g.DrawImage(Me._ResetImage, 0, 29)
+    If (Not Me._SwapImage Is Nothing) Then g.DrawImage(Me._SwapImage, 29, 0)
 
 
     ' The background is painted first so the foreground swatch covers the overlap.
-    g.FillRectangle(Brushes.White, _ForeRectangleInvalidate)
-    g.DrawRectangle(Pens.Black, _ForeRectangleInvalidate)
+    g.FillRectangle(Brushes.White, _BackRectangle)
+    g.DrawRectangle(Pens.Black, _BackRectangle)
 
-    Dim _BackgroundBrush As New SolidBrush(Me._BackColor)
+    Dim _SwatchBrush As New SolidBrush(Me._BackColor)
     ' Insetting by 2 and shrinking by 3 leaves a one-pixel white ring inside the black outline.
     ' For 16,16,28,28 the fill is 18,18,25,25.
-    g.FillRectangle(_BackgroundBrush, _ForeRectangleInvalidate.X + 2, _ForeRectangleInvalidate.Y + 2, _ForeRectangleInvalidate.Width - 3, _ForeRectangleInvalidate.Height - 3)
-    _BackgroundBrush.Dispose()
+    g.FillRectangle(_SwatchBrush, _BackRectangle.X + 2, _BackRectangle.Y + 2, _BackRectangle.Width - 3, _BackRectangle.Height - 3)
+    _SwatchBrush.Dispose()
 
     g.FillRectangle(Brushes.White, _ForeRectangle)
     g.DrawRectangle(Pens.Black, _ForeRectangle)
-    _BackgroundBrush = New SolidBrush(Me._ForeColor)
-    g.FillRectangle(_BackgroundBrush, _ForeRectangle.X + 2, _ForeRectangle.Y + 2, _ForeRectangle.Width - 3, _ForeRectangle.Height - 3)
-    _BackgroundBrush.Dispose()
+    _SwatchBrush = New SolidBrush(Me._ForeColor)
+    g.FillRectangle(_SwatchBrush, _ForeRectangle.X + 2, _ForeRectangle.Y + 2, _ForeRectangle.Width - 3, _ForeRectangle.Height - 3)
+    _SwatchBrush.Dispose()
 
   End Sub
 
@@ -102,7 +102,7 @@ Public NotInheritable Class ColorPicker
         ' bottom-left corner of the foreground swatch, and (16, 44) is that of the background one.
         Me.m_DropDown.ShowPicker(1, Me._ForeColor, Me, 0, 28)
 
-      ElseIf Me._ForeRegionInvalidate.IsVisible(e.X, e.Y) Then
+      ElseIf Me._BackRegion.IsVisible(e.X, e.Y) Then
         Me.m_DropDown.ShowPicker(2, Me._BackColor, Me, 16, 44)
 
       ElseIf Me._SwapRegion.IsVisible(e.X, e.Y) Then
@@ -112,7 +112,7 @@ Public NotInheritable Class ColorPicker
         Me.Invalidate()
         RaiseEvent ColorChanged(Me, Nothing)
 
-      ElseIf Me._BackRegion.IsVisible(e.X, e.Y) Then
+      ElseIf Me._ResetRegion.IsVisible(e.X, e.Y) Then
         Me._ForeColor = Color.Black
         Me._BackColor = Color.White
         Me.Invalidate()
@@ -132,11 +132,11 @@ Public NotInheritable Class ColorPicker
           RaiseEvent ColorChanged(Me, Nothing)
         End If
 
-      ElseIf Me._ForeRegionInvalidate.IsVisible(e.X, e.Y) Then
+      ElseIf Me._BackRegion.IsVisible(e.X, e.Y) Then
         Me._ColorDialog.Color = Me._BackColor
         If Me._ColorDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
           Me._BackColor = Me._ColorDialog.Color
-          Me.Invalidate(Me._ForeRegionInvalidate)
+          Me.Invalidate(Me._BackRegion)
           RaiseEvent ColorChanged(Me, Nothing)
         End If
 
@@ -164,7 +164,7 @@ Public NotInheritable Class ColorPicker
 
   Public Sub SetBackColor(ByVal value As Color)
     Me._BackColor = value
-    Me.Invalidate(Me._ForeRegionInvalidate)
+    Me.Invalidate(Me._BackRegion)
     RaiseEvent ColorChanged(Me, Nothing)
   End Sub
 
