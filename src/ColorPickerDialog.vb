@@ -150,7 +150,7 @@ Partial Public NotInheritable Class ColorPicker
       ''' Holds exactly 48 entries, six rows of eight. Changing the count shifts or breaks the
       ''' custom-color rows that start at index 48.
       ''' </summary>
-      Private Shared _SystemColorLight As Color() = New Color() {Color.White, Color.FromArgb(255, 192, 192), Color.FromArgb(255, 224, 192), Color.FromArgb(255, 255, 192), Color.FromArgb(192, 255, 192), Color.FromArgb(192, 255, 255), Color.FromArgb(192, 192, 255), Color.FromArgb(255, 192, 255), Color.FromArgb(224, 224, 224), Color.FromArgb(255, 128, 128), Color.FromArgb(255, 192, 128), Color.FromArgb(255, 255, 128), Color.FromArgb(128, 255, 128), Color.FromArgb(128, 255, 255), Color.FromArgb(128, 128, 255), Color.FromArgb(255, 128, 255), Color.Silver, Color.Red, Color.FromArgb(255, 128, 0), Color.Yellow, Color.Lime, Color.Aqua, Color.Blue, Color.Magenta, Color.Gray, Color.FromArgb(192, 0, 0), Color.FromArgb(192, 64, 0), Color.FromArgb(192, 192, 0), Color.FromArgb(0, 192, 0), Color.FromArgb(0, 192, 192), Color.FromArgb(0, 0, 192), Color.FromArgb(192, 0, 192), Color.FromArgb(64, 64, 64), Color.Maroon, Color.FromArgb(128, 64, 0), Color.Olive, Color.Green, Color.Teal, Color.Navy, Color.Purple, Color.Black, Color.FromArgb(64, 0, 0), Color.FromArgb(128, 64, 64), Color.FromArgb(64, 64, 0), Color.FromArgb(0, 64, 0), Color.FromArgb(0, 64, 64), Color.FromArgb(0, 0, 64), Color.FromArgb(64, 0, 64)}
+      Private Shared _BasicColors As Color() = New Color() {Color.White, Color.FromArgb(255, 192, 192), Color.FromArgb(255, 224, 192), Color.FromArgb(255, 255, 192), Color.FromArgb(192, 255, 192), Color.FromArgb(192, 255, 255), Color.FromArgb(192, 192, 255), Color.FromArgb(255, 192, 255), Color.FromArgb(224, 224, 224), Color.FromArgb(255, 128, 128), Color.FromArgb(255, 192, 128), Color.FromArgb(255, 255, 128), Color.FromArgb(128, 255, 128), Color.FromArgb(128, 255, 255), Color.FromArgb(128, 128, 255), Color.FromArgb(255, 128, 255), Color.Silver, Color.Red, Color.FromArgb(255, 128, 0), Color.Yellow, Color.Lime, Color.Aqua, Color.Blue, Color.Magenta, Color.Gray, Color.FromArgb(192, 0, 0), Color.FromArgb(192, 64, 0), Color.FromArgb(192, 192, 0), Color.FromArgb(0, 192, 0), Color.FromArgb(0, 192, 192), Color.FromArgb(0, 0, 192), Color.FromArgb(192, 0, 192), Color.FromArgb(64, 64, 64), Color.Maroon, Color.FromArgb(128, 64, 0), Color.Olive, Color.Green, Color.Teal, Color.Navy, Color.Purple, Color.Black, Color.FromArgb(64, 0, 0), Color.FromArgb(128, 64, 64), Color.FromArgb(64, 64, 0), Color.FromArgb(0, 64, 0), Color.FromArgb(0, 64, 64), Color.FromArgb(0, 0, 64), Color.FromArgb(64, 0, 64)}
 
       Public Sub New(ByVal _ColorDialog As ColorDialog)
 
@@ -168,39 +168,39 @@ Partial Public NotInheritable Class ColorPicker
         ' integers, hence FromOle.
         Dim _CustomColorsIndex As Integer = 48
         Dim _Graphics As Graphics = e.Graphics
-        Dim _X As Integer = 0
+        Dim _Index As Integer = 0
         Dim _Color As Color
 
 
         ' Runs 64 times, for indexes 0 to 63, filling eight rows.
         Do
-          If (_X < _CustomColorsIndex) Then
-            _Color = _SystemColorLight(_X)
+          If (_Index < _CustomColorsIndex) Then
+            _Color = _BasicColors(_Index)
           Else
             _Color = ColorTranslator.FromOle( _
-              Me._ColorDialog.CustomColors(_X - _CustomColorsIndex))
+              Me._ColorDialog.CustomColors(_Index - _CustomColorsIndex))
           End If
 
 
           ' Uses 8 columns at a 24 pixel pitch, 20 pixel swatches and a 4 pixel margin. For
           ' example, index 13 is column 5, row 1, at (124, 28).
-          Dim _XCoord As Integer = 4 + ((_X Mod 8) * 24)
-          Dim _YCoord As Integer = 4 + ((_X \ 8) * 24)
+          Dim _XCoord As Integer = 4 + ((_Index Mod 8) * 24)
+          Dim _YCoord As Integer = 4 + ((_Index \ 8) * 24)
 
           Dim _Brush As New SolidBrush(_Color)
           _Graphics.FillRectangle(_Brush, _XCoord, _YCoord, 20, 20)
           _Brush.Dispose()
           ControlPaint.DrawBorder3D(_Graphics, _XCoord, _YCoord, 20, 20, Border3DStyle.Sunken)
 
-          If _X = Me._PickedIndex Then
+          If _Index = Me._PickedIndex Then
             Dim _FocusRectangle As Rectangle = New Rectangle(_XCoord, _YCoord, 20, 20)
             ' Inflating by 2 puts the focus box just outside the sunken border.
             _FocusRectangle.Inflate(2, 2)
             ControlPaint.DrawFocusRectangle(_Graphics, _FocusRectangle)
           End If
 
-          _X = _X + 1
-        Loop Until _X > 63
+          _Index = _Index + 1
+        Loop Until _Index > 63
 
       End Sub
 

@@ -163,7 +163,7 @@ Partial Public NotInheritable Class ColorPicker
       ''' The colour of swatch 0 to 63, as OnPaint draws it.
       ''' </summary>
       Private Function GetSwatchColor(ByVal index As Integer) As Color
-        If index < 48 Then Return _SystemColorLight(index)
+        If index < 48 Then Return _BasicColors(index)
         Return ColorTranslator.FromOle(Me._ColorDialog.CustomColors(index - 48))
       End Function
 
