@@ -1,13 +1,13 @@
 Public NotInheritable Class ShapeToolPanel
 
     Private m_EditMode As ImageEditor.ShapeKind = ImageEditor.ShapeKind.Rectangle
-    Private m_Parent As ImageEditor
+    Private m_Editor As ImageEditor
 
-    Public Sub New(ByVal ctrlParent As ImageEditor)
+    Public Sub New(ByVal editor As ImageEditor)
         MyBase.New()
         InitializeComponent()
 
-        m_Parent = ctrlParent
+        m_Editor = editor
 
         AeroGlassExtender.ApplyRenderer(Me.SizeToolStrip)
         AeroGlassExtender.ApplyRenderer(Me.ShapeToolStrip)
@@ -28,13 +28,13 @@ Public NotInheritable Class ShapeToolPanel
             Me.SizeComboBox.Items.Add(i)
         Next
 
-        m_Parent = ctrlParent
+        m_Editor = editor
 
         'Set default tool
-        Select Case m_Parent.ShapeType
+        Select Case m_Editor.ShapeType
 
             ' The click handlers read neither sender nor e, so calling them with Nothing selects
-            ' the tool and checks its button. They write the mode back to m_Parent, so it must be
+            ' the tool and checks its button. They write the mode back to m_Editor, so it must be
             ' set first. Any other mode leaves every shape button unchecked.
             Case ImageEditor.ShapeKind.Rectangle
                 RectangleButton_Click(Nothing, Nothing)
@@ -129,39 +129,39 @@ Public NotInheritable Class ShapeToolPanel
     End Sub
 
     Private Sub RectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RectangleButton.Click
-        m_Parent.ShapeType = ImageEditor.ShapeKind.Rectangle
-        SetFocus(Me.RectangleButton)
+        m_Editor.ShapeType = ImageEditor.ShapeKind.Rectangle
+        SetCheckedButton(Me.RectangleButton)
     End Sub
 
     Private Sub ArrowButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArrowButton.Click
-        m_Parent.ShapeType = ImageEditor.ShapeKind.Arrow
-        SetFocus(Me.ArrowButton)
+        m_Editor.ShapeType = ImageEditor.ShapeKind.Arrow
+        SetCheckedButton(Me.ArrowButton)
     End Sub
 
     Private Sub FilledRectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilledRectangleButton.Click
-        m_Parent.ShapeType = ImageEditor.ShapeKind.FilledRectangle
-        SetFocus(Me.FilledRectangleButton)
+        m_Editor.ShapeType = ImageEditor.ShapeKind.FilledRectangle
+        SetCheckedButton(Me.FilledRectangleButton)
     End Sub
 
     Private Sub RoundedRectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RoundedRectangleButton.Click
-        m_Parent.ShapeType = ImageEditor.ShapeKind.RoundedRectangle
-        SetFocus(Me.RoundedRectangleButton)
+        m_Editor.ShapeType = ImageEditor.ShapeKind.RoundedRectangle
+        SetCheckedButton(Me.RoundedRectangleButton)
     End Sub
 
 
     Private Sub CircleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CircleButton.Click
-        m_Parent.ShapeType = ImageEditor.ShapeKind.Circle
-        SetFocus(Me.CircleButton)
+        m_Editor.ShapeType = ImageEditor.ShapeKind.Circle
+        SetCheckedButton(Me.CircleButton)
     End Sub
 
     Private Sub FilledRoundedRectangleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilledRoundedRectangleButton.Click
-        m_Parent.ShapeType = ImageEditor.ShapeKind.FilledRoundedRectangle
-        SetFocus(Me.FilledRoundedRectangleButton)
+        m_Editor.ShapeType = ImageEditor.ShapeKind.FilledRoundedRectangle
+        SetCheckedButton(Me.FilledRoundedRectangleButton)
     End Sub
 
     Private Sub FilledCircleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilledCircleButton.Click
-        m_Parent.ShapeType = ImageEditor.ShapeKind.FilledCircle
-        SetFocus(Me.FilledCircleButton)
+        m_Editor.ShapeType = ImageEditor.ShapeKind.FilledCircle
+        SetCheckedButton(Me.FilledCircleButton)
     End Sub
 
 
@@ -169,7 +169,7 @@ Public NotInheritable Class ShapeToolPanel
     ''' Works like a radio group: only the target is checked among the buttons on its owner strip.
     ''' Owner must be set, so the button has to sit on a ToolStrip. Keyboard focus does not move.
     ''' </summary>
-    Private Sub SetFocus(ByVal ctrlTarget As ToolStripButton)
+    Private Sub SetCheckedButton(ByVal ctrlTarget As ToolStripButton)
         For Each ctrlItem As ToolStripItem In ctrlTarget.Owner.Items
             If ctrlItem Is ctrlTarget Then
                 ctrlTarget.Checked = True
