@@ -55,13 +55,13 @@ Partial Public Class ShapeToolOptions
 #Region "Properties"
     Public Property LineSize() As Integer
         Get
-            Dim num1 As Integer = 1
+            Dim size As Integer = 1
             ' Empty or non-numeric text reads as 1. Typed text is not clamped here, so "600" comes
             ' back as 600 until the setter writes it.
-            If Not Integer.TryParse(Me.ToolStripComboBox1.Text, num1) Then
+            If Not Integer.TryParse(Me.ToolStripComboBox1.Text, size) Then
                 Return 1
             End If
-            Return num1
+            Return size
         End Get
         Set
             ' Clamps to 1..500, so Decrease at 1 stays at 1, and Increase after a typed 600 gives
@@ -165,11 +165,11 @@ Partial Public Class ShapeToolOptions
     Private Sub SetCheckedButton(b As ToolStripButton)
         ' Needs a button already placed on a ToolStrip, since Owner is read. Only buttons on that
         ' same strip are unchecked, which keeps a single shape checked.
-        For Each obj As ToolStripItem In b.Owner.Items
-            If obj Is b Then
+        For Each item As ToolStripItem In b.Owner.Items
+            If item Is b Then
                 b.Checked = True
-            ElseIf TypeOf obj Is ToolStripButton Then
-                CType(obj, ToolStripButton).Checked = False
+            ElseIf TypeOf item Is ToolStripButton Then
+                CType(item, ToolStripButton).Checked = False
             End If
         Next
     End Sub
