@@ -100,10 +100,10 @@ Public NotInheritable Class ImageResizeDialog
             AspectLocked = False
         End If
     End Sub
-    Public Function ResizeImage(ByVal img1 As Drawing.Image) As Drawing.Image
+    Public Function ResizeImage(ByVal sourceImage As Drawing.Image) As Drawing.Image
         Dim graph As Drawing.Graphics
-        Dim img As Drawing.Bitmap
-        Dim newsize As New Drawing.Size(img1.Width, img1.Height)
+        Dim bitmap As Drawing.Bitmap
+        Dim newsize As New Drawing.Size(sourceImage.Width, sourceImage.Height)
         If (RadioButtonPercentage.Checked) Then
             ' Decimal math rounded by CInt, e.g. 640 at 150% gives 960; halves round to even.
             newsize.Width = CInt(newsize.Width * NumericUpDownPercentage.Value / 100)
@@ -118,33 +118,33 @@ Public NotInheritable Class ImageResizeDialog
         newsize.Height = Math.Max(1, newsize.Height)
         newsize.Height = Math.Min(newsize.Height, 5000)
         newsize.Width = Math.Min(newsize.Width, 5000)
-        img = New Drawing.Bitmap(newsize.Width, newsize.Height)
-        graph = Drawing.Graphics.FromImage(img)
+        bitmap = New Drawing.Bitmap(newsize.Width, newsize.Height)
+        graph = Drawing.Graphics.FromImage(bitmap)
         Select Case AnchorValue
             Case Drawing.ContentAlignment.TopLeft
-                graph.DrawImage(img1, 0, 0, img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, 0, 0, sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.TopCenter
                 ' A canvas smaller than the image gives a negative offset and crops it; for
                 ' example, (100 - 51) \ 2 = 24.
-                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, 0, img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, (newsize.Width - sourceImage.Width) \ 2, 0, sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.TopRight
-                graph.DrawImage(img1, newsize.Width - img1.Width, 0, img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, newsize.Width - sourceImage.Width, 0, sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.MiddleLeft
-                graph.DrawImage(img1, 0, (newsize.Height - img1.Height) \ 2, img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, 0, (newsize.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.MiddleCenter
-                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, (newsize.Height - img1.Height) \ 2, img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, (newsize.Width - sourceImage.Width) \ 2, (newsize.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.MiddleRight
-                graph.DrawImage(img1, newsize.Width - img1.Width, (newsize.Height - img1.Height) \ 2, img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, newsize.Width - sourceImage.Width, (newsize.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.BottomLeft
-                graph.DrawImage(img1, 0, newsize.Height - img1.Height, img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, 0, newsize.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.BottomCenter
-                graph.DrawImage(img1, (newsize.Width - img1.Width) \ 2, (newsize.Height - img1.Height), img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, (newsize.Width - sourceImage.Width) \ 2, (newsize.Height - sourceImage.Height), sourceImage.Width, sourceImage.Height)
             Case Drawing.ContentAlignment.BottomRight
-                graph.DrawImage(img1, newsize.Width - img1.Width, (newsize.Height - img1.Height), img1.Width, img1.Height)
+                graph.DrawImage(sourceImage, newsize.Width - sourceImage.Width, (newsize.Height - sourceImage.Height), sourceImage.Width, sourceImage.Height)
         End Select
         graph.Dispose()
-        ' The caller owns the new bitmap; img1 is left as passed.
-        Return img
+        ' The caller owns the new bitmap; sourceImage is left as passed.
+        Return bitmap
     End Function
 
     Private Sub RadioButtonPercentage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonPercentage.CheckedChanged
