@@ -129,24 +129,24 @@ Public NotInheritable Class CanvasSizeDialog
     End Sub
 
     Public Function GetImage(sourceImage As Image) As Image
-        Dim img_Size As Size = New Size(sourceImage.Width, sourceImage.Height)
+        Dim canvasSize As Size = New Size(sourceImage.Width, sourceImage.Height)
         If Me.RadioButtonPercentage.Checked Then
             ' Decimal math with banker's rounding: 640 at 150% gives 960, and 5 at 50% gives 2.5,
             ' which rounds to 2.
-            img_Size.Width = CInt(Math.Round(New Decimal(img_Size.Width) * Me.NumericUpDownPercentage.Value / 100))
-            img_Size.Height = CInt(Math.Round(New Decimal(img_Size.Height) * Me.NumericUpDownPercentage.Value / 100))
+            canvasSize.Width = CInt(Math.Round(New Decimal(canvasSize.Width) * Me.NumericUpDownPercentage.Value / 100))
+            canvasSize.Height = CInt(Math.Round(New Decimal(canvasSize.Height) * Me.NumericUpDownPercentage.Value / 100))
         Else
-            img_Size.Width = CInt(Me.NumericUpDownWidth.Value)
-            img_Size.Height = CInt(Me.NumericUpDownHeight.Value)
+            canvasSize.Width = CInt(Me.NumericUpDownWidth.Value)
+            canvasSize.Height = CInt(Me.NumericUpDownHeight.Value)
         End If
         ' The percentage can be 0, but a Bitmap needs both sides to be at least 1. The 5000 cap
         ' matches the absolute-size limit.
-        img_Size.Width = Math.Max(1, img_Size.Width)
-        img_Size.Height = Math.Max(1, img_Size.Height)
-        img_Size.Height = Math.Min(img_Size.Height, 5000)
-        img_Size.Width = Math.Min(img_Size.Width, 5000)
+        canvasSize.Width = Math.Max(1, canvasSize.Width)
+        canvasSize.Height = Math.Max(1, canvasSize.Height)
+        canvasSize.Height = Math.Min(canvasSize.Height, 5000)
+        canvasSize.Width = Math.Min(canvasSize.Width, 5000)
 
-        Dim bitmap As Bitmap = New Bitmap(img_Size.Width, img_Size.Height)
+        Dim bitmap As Bitmap = New Bitmap(canvasSize.Width, canvasSize.Height)
         Dim graphic As Graphics = Graphics.FromImage(bitmap)
         ' The source is drawn at its own size, not scaled. When it is larger than the canvas,
         ' negative offsets crop it. Example: a 300-wide source on a 100-wide canvas, centred, is
@@ -156,28 +156,28 @@ Public NotInheritable Class CanvasSizeDialog
                 graphic.DrawImage(sourceImage, 0, 0, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.TopCenter
-                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, 0, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, (canvasSize.Width - sourceImage.Width) \ 2, 0, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.TopRight
-                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, 0, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, canvasSize.Width - sourceImage.Width, 0, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.MiddleLeft
-                graphic.DrawImage(sourceImage, 0, (img_Size.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, 0, (canvasSize.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.MiddleCenter
-                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, (img_Size.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, (canvasSize.Width - sourceImage.Width) \ 2, (canvasSize.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.MiddleRight
-                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, (img_Size.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, canvasSize.Width - sourceImage.Width, (canvasSize.Height - sourceImage.Height) \ 2, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.BottomLeft
-                graphic.DrawImage(sourceImage, 0, img_Size.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, 0, canvasSize.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.BottomCenter
-                graphic.DrawImage(sourceImage, (img_Size.Width - sourceImage.Width) \ 2, img_Size.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, (canvasSize.Width - sourceImage.Width) \ 2, canvasSize.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
                 Exit Select
             Case ContentAlignment.BottomRight
-                graphic.DrawImage(sourceImage, img_Size.Width - sourceImage.Width, img_Size.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
+                graphic.DrawImage(sourceImage, canvasSize.Width - sourceImage.Width, canvasSize.Height - sourceImage.Height, sourceImage.Width, sourceImage.Height)
                 Exit Select
         End Select
         ' Only the Graphics is released here. The caller owns the returned bitmap and must dispose
