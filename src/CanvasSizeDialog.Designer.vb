@@ -37,7 +37,7 @@ Partial Class CanvasSizeDialog
         Me.Label7 = New System.Windows.Forms.Label()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.ComboBoxAnchor = New System.Windows.Forms.ComboBox()
-        Me.AnchorControl1 = New ToolbarPanel()
+        Me.AnchorControl1 = New AnchorControl()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.ButtonCancel = New System.Windows.Forms.Button()
         Me.ButtonOK = New System.Windows.Forms.Button()
@@ -215,5 +215,5 @@ Partial Class CanvasSizeDialog
     Friend WithEvents ButtonCancel As System.Windows.Forms.Button
     Friend WithEvents ButtonOK As System.Windows.Forms.Button
     Friend WithEvents ComboBoxAnchor As System.Windows.Forms.ComboBox
-    Friend WithEvents AnchorControl1 As ToolbarPanel
+    Friend WithEvents AnchorControl1 As AnchorControl
 End Class

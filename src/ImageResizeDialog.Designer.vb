@@ -37,7 +37,7 @@ Partial Class ImageResizeDialog
         Me.UnitLabel = New System.Windows.Forms.Label
         Me.ModeGroupBox = New System.Windows.Forms.GroupBox
         Me.AnchorComboBox = New System.Windows.Forms.ComboBox
-        Me.AnchorPicker = New ToolbarPanel
+        Me.AnchorPicker = New AnchorControl
         Me.SizeGroupBox = New System.Windows.Forms.GroupBox
         Me.DismissButton = New System.Windows.Forms.Button
         Me.ConfirmButton = New System.Windows.Forms.Button
@@ -215,5 +215,5 @@ Partial Class ImageResizeDialog
     Friend WithEvents DismissButton As System.Windows.Forms.Button
     Friend WithEvents ConfirmButton As System.Windows.Forms.Button
     Friend WithEvents AnchorComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents AnchorPicker As ToolbarPanel
+    Friend WithEvents AnchorPicker As AnchorControl
 End Class

@@ -1,4 +1,4 @@
-Partial Class ToolbarPanel
+Partial Class AnchorControl
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -89,7 +89,7 @@ Partial Class ToolbarPanel
         Me.Button9.TabIndex = 8
         Me.Button9.UseVisualStyleBackColor = True
         '
-        'ToolbarPanel
+        'AnchorControl
         '
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Button2)
@@ -100,7 +100,7 @@ Partial Class ToolbarPanel
         Me.Controls.Add(Me.Button7)
         Me.Controls.Add(Me.Button8)
         Me.Controls.Add(Me.Button9)
-        Me.Name = "ToolbarPanel"
+        Me.Name = "AnchorControl"
         Me.Size = New System.Drawing.Size(78, 78)
         Me.ResumeLayout(False)
 

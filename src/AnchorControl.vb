@@ -7,9 +7,9 @@ Imports System.Runtime.InteropServices
 #End Region
 
 
-#Region " ToolbarPanel Control "
+#Region " AnchorControl Control "
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Public NotInheritable Class ToolbarPanel
+Partial Public NotInheritable Class AnchorControl
     Inherits System.Windows.Forms.UserControl
 
 #Region "Private Fields"
