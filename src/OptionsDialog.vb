@@ -29,16 +29,15 @@ Public Class OptionsDialog
         Me.CheckBoxCaptureKeyShift.Checked = ((My.Settings.HotKey And Keys.Shift) <> 0)
         Dim captureKey As Keys = My.Settings.HotKey
         If ((captureKey And Keys.Alt) <> Keys.None) Then
-            ' &H40000, &H20000 and &H10000 are the Keys.Alt, Keys.Control and Keys.Shift bits.
-            ' Removing each bit that is set leaves only the key code. For example, Control plus F5
-            ' (&H20074) becomes F5 (&H74).
-            captureKey -= &H40000
+            ' Removing each modifier bit that is set leaves only the key code. For example, Control
+            ' plus F5 becomes F5.
+            captureKey -= Keys.Alt
         End If
         If ((captureKey And Keys.Control) <> Keys.None) Then
-            captureKey -= &H20000
+            captureKey -= Keys.Control
         End If
         If ((captureKey And Keys.Shift) <> Keys.None) Then
-            captureKey -= &H10000
+            captureKey -= Keys.Shift
         End If
 
         Dim selectedKey As String = System.Enum.GetName(GetType(Keys), captureKey)
