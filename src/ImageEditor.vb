@@ -1096,35 +1096,35 @@ Partial Public NotInheritable Class ImageEditor
             End If
 
             ' top left
-            If Painter.NearHit(rect.X - 3, rect.Y - 3, p) Then
+            If Painter.NearHit(rect.X - GRIP_SIZE, rect.Y - GRIP_SIZE, p) Then
                 hit = HitArea.SelectionResizeTopLeft
             End If
             ' top
-            If Painter.NearHit(rect.X + rect.Width \ 2, rect.Y - 3, p) Then
+            If Painter.NearHit(rect.X + rect.Width \ 2, rect.Y - GRIP_SIZE, p) Then
                 hit = HitArea.SelectionResizeTop
             End If
             ' top right
-            If Painter.NearHit(rect.Right + 3, rect.Y - 3, p) Then
+            If Painter.NearHit(rect.Right + GRIP_SIZE, rect.Y - GRIP_SIZE, p) Then
                 hit = HitArea.SelectionResizeTopRight
             End If
             ' middle right
-            If Painter.NearHit(rect.Right + 3, rect.Y + rect.Height \ 2, p) Then
+            If Painter.NearHit(rect.Right + GRIP_SIZE, rect.Y + rect.Height \ 2, p) Then
                 hit = HitArea.SelectionResizeMiddleRight
             End If
             ' bottom right
-            If Painter.NearHit(rect.Right + 3, rect.Bottom + 3, p) Then
+            If Painter.NearHit(rect.Right + GRIP_SIZE, rect.Bottom + GRIP_SIZE, p) Then
                 hit = HitArea.SelectionResizeBottomRight
             End If
             ' bottom
-            If Painter.NearHit(rect.X + rect.Width \ 2, rect.Bottom + 3, p) Then
+            If Painter.NearHit(rect.X + rect.Width \ 2, rect.Bottom + GRIP_SIZE, p) Then
                 hit = HitArea.SelectionResizeBottom
             End If
             ' bottom left
-            If Painter.NearHit(rect.X - 3, rect.Bottom + 3, p) Then
+            If Painter.NearHit(rect.X - GRIP_SIZE, rect.Bottom + GRIP_SIZE, p) Then
                 hit = HitArea.SelectionResizeBottomLeft
             End If
             ' middle left
-            If Painter.NearHit(rect.X - 3, rect.Y + rect.Height \ 2, p) Then
+            If Painter.NearHit(rect.X - GRIP_SIZE, rect.Y + rect.Height \ 2, p) Then
                 hit = HitArea.SelectionResizeMiddleLeft
             End If
         End If
@@ -1136,35 +1136,35 @@ Partial Public NotInheritable Class ImageEditor
         Dim canvasRect As Rectangle = Rectangle.Ceiling(canvasRectangle)
 
         ' top left
-        If Painter.NearHit(canvasRect.X - 3, canvasRect.Y - 3, p) Then
+        If Painter.NearHit(canvasRect.X - GRIP_SIZE, canvasRect.Y - GRIP_SIZE, p) Then
             hit = HitArea.CanvasResizeTopLeft
         End If
         ' top
-        If Painter.NearHit(canvasRect.X + canvasRect.Width \ 2, canvasRect.Y - 3, p) Then
+        If Painter.NearHit(canvasRect.X + canvasRect.Width \ 2, canvasRect.Y - GRIP_SIZE, p) Then
             hit = HitArea.CanvasResizeTop
         End If
         ' top right
-        If Painter.NearHit(canvasRect.Right + 3, canvasRect.Y - 3, p) Then
+        If Painter.NearHit(canvasRect.Right + GRIP_SIZE, canvasRect.Y - GRIP_SIZE, p) Then
             hit = HitArea.CanvasResizeTopRight
         End If
         ' middle right
-        If Painter.NearHit(canvasRect.Right + 3, canvasRect.Y + canvasRect.Height \ 2, p) Then
+        If Painter.NearHit(canvasRect.Right + GRIP_SIZE, canvasRect.Y + canvasRect.Height \ 2, p) Then
             hit = HitArea.CanvasResizeMiddleRight
         End If
         ' bottom right
-        If Painter.NearHit(canvasRect.Right + 3, canvasRect.Bottom + 3, p) Then
+        If Painter.NearHit(canvasRect.Right + GRIP_SIZE, canvasRect.Bottom + GRIP_SIZE, p) Then
             hit = HitArea.CanvasResizeBottomRight
         End If
         ' bottom
-        If Painter.NearHit(canvasRect.X + canvasRect.Width \ 2, canvasRect.Bottom + 3, p) Then
+        If Painter.NearHit(canvasRect.X + canvasRect.Width \ 2, canvasRect.Bottom + GRIP_SIZE, p) Then
             hit = HitArea.CanvasResizeBottom
         End If
         ' bottom left
-        If Painter.NearHit(canvasRect.X - 3, canvasRect.Bottom + 3, p) Then
+        If Painter.NearHit(canvasRect.X - GRIP_SIZE, canvasRect.Bottom + GRIP_SIZE, p) Then
             hit = HitArea.CanvasResizeBottomLeft
         End If
         ' middle left
-        If Painter.NearHit(canvasRect.X - 3, canvasRect.Y + canvasRect.Height \ 2, p) Then
+        If Painter.NearHit(canvasRect.X - GRIP_SIZE, canvasRect.Y + canvasRect.Height \ 2, p) Then
             hit = HitArea.CanvasResizeMiddleLeft
         End If
 
@@ -1531,14 +1531,14 @@ Partial Public NotInheritable Class ImageEditor
             ' positions.
             Dim gripRect As Rectangle = Painter.ImageToControl(selectionRect, m_Zoom, IMAGE_BORDER)
             Painter.DrawSelectionRectangle(g, gripRect, False)
-            Painter.DrawGrip(g, gripRect.X - 3, gripRect.Y - 3)
-            Painter.DrawGrip(g, gripRect.X + gripRect.Width \ 2, gripRect.Y - 3)
-            Painter.DrawGrip(g, gripRect.Right + 3, gripRect.Y - 3)
-            Painter.DrawGrip(g, gripRect.Right + 3, gripRect.Y + gripRect.Height \ 2)
-            Painter.DrawGrip(g, gripRect.Right + 3, gripRect.Bottom + 3)
-            Painter.DrawGrip(g, gripRect.X + gripRect.Width \ 2, gripRect.Bottom + 3)
-            Painter.DrawGrip(g, gripRect.X - 3, gripRect.Bottom + 3)
-            Painter.DrawGrip(g, gripRect.X - 3, gripRect.Y + gripRect.Height \ 2)
+            Painter.DrawGrip(g, gripRect.X - GRIP_SIZE, gripRect.Y - GRIP_SIZE)
+            Painter.DrawGrip(g, gripRect.X + gripRect.Width \ 2, gripRect.Y - GRIP_SIZE)
+            Painter.DrawGrip(g, gripRect.Right + GRIP_SIZE, gripRect.Y - GRIP_SIZE)
+            Painter.DrawGrip(g, gripRect.Right + GRIP_SIZE, gripRect.Y + gripRect.Height \ 2)
+            Painter.DrawGrip(g, gripRect.Right + GRIP_SIZE, gripRect.Bottom + GRIP_SIZE)
+            Painter.DrawGrip(g, gripRect.X + gripRect.Width \ 2, gripRect.Bottom + GRIP_SIZE)
+            Painter.DrawGrip(g, gripRect.X - GRIP_SIZE, gripRect.Bottom + GRIP_SIZE)
+            Painter.DrawGrip(g, gripRect.X - GRIP_SIZE, gripRect.Y + gripRect.Height \ 2)
         End If
 
         ' canvas border with grips
@@ -1548,14 +1548,14 @@ Partial Public NotInheritable Class ImageEditor
         Static dotPen As New Pen(Color.Black)
         dotPen.DashStyle = DashStyle.Dot
         g.DrawRectangle(dotPen, canvasRect)
-        Painter.DrawGrip(g, canvasRect.X - 3, canvasRect.Y - 3)
-        Painter.DrawGrip(g, canvasRect.X + canvasRect.Width \ 2, canvasRect.Y - 3)
-        Painter.DrawGrip(g, canvasRect.Right + 3, canvasRect.Y - 3)
-        Painter.DrawGrip(g, canvasRect.Right + 3, canvasRect.Y + canvasRect.Height \ 2)
-        Painter.DrawGrip(g, canvasRect.Right + 3, canvasRect.Bottom + 3)
-        Painter.DrawGrip(g, canvasRect.X + canvasRect.Width \ 2, canvasRect.Bottom + 3)
-        Painter.DrawGrip(g, canvasRect.X - 3, canvasRect.Bottom + 3)
-        Painter.DrawGrip(g, canvasRect.X - 3, canvasRect.Y + canvasRect.Height \ 2)
+        Painter.DrawGrip(g, canvasRect.X - GRIP_SIZE, canvasRect.Y - GRIP_SIZE)
+        Painter.DrawGrip(g, canvasRect.X + canvasRect.Width \ 2, canvasRect.Y - GRIP_SIZE)
+        Painter.DrawGrip(g, canvasRect.Right + GRIP_SIZE, canvasRect.Y - GRIP_SIZE)
+        Painter.DrawGrip(g, canvasRect.Right + GRIP_SIZE, canvasRect.Y + canvasRect.Height \ 2)
+        Painter.DrawGrip(g, canvasRect.Right + GRIP_SIZE, canvasRect.Bottom + GRIP_SIZE)
+        Painter.DrawGrip(g, canvasRect.X + canvasRect.Width \ 2, canvasRect.Bottom + GRIP_SIZE)
+        Painter.DrawGrip(g, canvasRect.X - GRIP_SIZE, canvasRect.Bottom + GRIP_SIZE)
+        Painter.DrawGrip(g, canvasRect.X - GRIP_SIZE, canvasRect.Y + canvasRect.Height \ 2)
     End Sub
 
 #End Region
@@ -2196,8 +2196,8 @@ Partial Public NotInheritable Class ImageEditor
         ''' at the same corner, is slightly smaller.
         ''' </summary>
         Public Shared Sub DrawGrip(ByRef g As Graphics, ByVal p As Point)
-            Dim x As Single = p.X - 3
-            Dim y As Single = p.Y - 3
+            Dim x As Single = p.X - GRIP_SIZE
+            Dim y As Single = p.Y - GRIP_SIZE
             Static gripPen As Pen = Pens.Black
 
             g.FillRectangle(Brushes.White, x + 1, y + 1, 5, 5)
@@ -2218,8 +2218,8 @@ Partial Public NotInheritable Class ImageEditor
         ''' grip centre.
         ''' </summary>
         Public Shared Function NearHit(ByVal gripPoint As Point, ByVal point As Point) As Boolean
-            Dim x As Single = gripPoint.X - 3
-            Dim y As Single = gripPoint.Y - 3
+            Dim x As Single = gripPoint.X - NEARHIT_DISTANCE
+            Dim y As Single = gripPoint.Y - NEARHIT_DISTANCE
             Dim gripRect As Rectangle = New Rectangle(CInt(x), CInt(y), 6, 6)
             Return gripRect.Contains(point)
         End Function
