@@ -368,43 +368,43 @@ Partial Public NotInheritable Class RegionSelectForm
 
             'Since toolTipAnchor has been accounted for, draw it correctly by calculating elsewhere from
             'TopLeft co-ordinates of the screen
-            Dim rc2 As Rectangle = captureBox
+            Dim toolTipRect As Rectangle = captureBox
             ' Top keeps the stored location, Right moves to the top-right corner, Bottom to the
             ' bottom-right and Left to the bottom-left.
             Select Case (toolTipAnchor)
                 Case AnchorStyles.Top
                     Exit Select
                 Case AnchorStyles.Right
-                    rc2.Location = New Point(Me.Width - captureBox.Width, 0)
+                    toolTipRect.Location = New Point(Me.Width - captureBox.Width, 0)
                     Exit Select
                 Case AnchorStyles.Bottom
-                    rc2.Location = New Point(Me.Width - captureBox.Width, Me.Height - captureBox.Height)
+                    toolTipRect.Location = New Point(Me.Width - captureBox.Width, Me.Height - captureBox.Height)
                     Exit Select
                 Case AnchorStyles.Left
-                    rc2.Location = New Point(0, Me.Height - captureBox.Height)
+                    toolTipRect.Location = New Point(0, Me.Height - captureBox.Height)
                     Exit Select
             End Select
 
             'Draw Toolbar tooltip border
-            DrawOptionsToolBar(gr, rc2, True)
+            DrawOptionsToolBar(gr, toolTipRect, True)
 
             ' Created on every paint and disposed at the end of this block.
             Dim fntTitle As New Font(Me.Font.Name, 12, FontStyle.Bold)
             Dim fnt As New Font(Me.Font.Name, 12, FontStyle.Regular)
             ' Text area inside the border, with a 20-pixel left margin, 4 on the right, 18 on top
             ' and 2 at the bottom.
-            rc2.Width = rc2.Width - 24
-            rc2.X = rc2.X + 20
-            rc2.Y = rc2.Y + 18
-            rc2.Height = rc2.Height - 20
+            toolTipRect.Width = toolTipRect.Width - 24
+            toolTipRect.X = toolTipRect.X + 20
+            toolTipRect.Y = toolTipRect.Y + 18
+            toolTipRect.Height = toolTipRect.Height - 20
 
-            gr.DrawString(toolTipTitle, fntTitle, Brushes.Black, rc2)
+            gr.DrawString(toolTipTitle, fntTitle, Brushes.Black, toolTipRect)
             ' The body starts 2 pixels below one title line, so a title that wraps runs into the
             ' body text.
             Dim vSpace As Integer = 2 + fntTitle.Height
-            rc2.Y = rc2.Y + vSpace
-            rc2.Height = rc2.Height - vSpace
-            gr.DrawString(toolTipText, fnt, Brushes.Black, rc2)
+            toolTipRect.Y = toolTipRect.Y + vSpace
+            toolTipRect.Height = toolTipRect.Height - vSpace
+            gr.DrawString(toolTipText, fnt, Brushes.Black, toolTipRect)
             fntTitle.Dispose()
             fnt.Dispose()
         End If
