@@ -290,6 +290,9 @@ Public Module AppIcons
             .Replace("%MM%", time.ToString("MM")).Replace("%dd%", time.ToString("dd")).Replace("%DD%", time.ToString("dd")) _
             .Replace("%HH%", time.ToString("HH")).Replace("%mm%", time.ToString("mm")).Replace("%ss%", time.ToString("ss")) _
             .Replace("%sss%", time.ToString("fff")).Replace("%appDir%", Application.StartupPath)
+        ' Only an image format's extension is replaced; any other name keeps all of its text and gets
+        ' a closing dot, after which ChangeExtension adds the format's extension.
+        If Array.IndexOf({".bmp", ".png", ".tiff", ".gif", ".jpg", ".wmf", ".emf", ".ico"}, IO.Path.GetExtension(fileName).ToLowerInvariant()) < 0 Then fileName &= "."
         fileName = IO.Path.ChangeExtension(fileName, My.Settings.ImageOutputSaveImageFormat)
         Dim filePath As String = IO.Path.Combine(My.Settings.ImageOutputSaveDirectory, fileName)
         If filePath.Contains("%NUM%") Then

@@ -188,6 +188,11 @@ Public Class CaptureTests
         File.WriteAllText(Path.Combine(folder, "2024-03-05 1.png"), "")
         File.WriteAllText(Path.Combine(folder, "2024-03-05 2.png"), "")
         Assert.Equal(Path.Combine(folder, "2024-03-05 3.png"), AppIcons.GetSaveDirectFileName(time))
+
+        PrintScreen.My.Settings.ImageOutputSaveFilename = "%DD%.%MM%.%YYYY% %NUM%"
+        Assert.Equal(Path.Combine(folder, "05.03.2024 1.png"), AppIcons.GetSaveDirectFileName(time))
+        File.WriteAllText(Path.Combine(folder, "05.03.2024 1.png"), "")
+        Assert.Equal(Path.Combine(folder, "05.03.2024 2.png"), AppIcons.GetSaveDirectFileName(time))
     End Sub
 
     <Fact>
