@@ -26,6 +26,11 @@ Public Module AppIcons
     ''' </summary>
     Public ReadOnly g_AppSettingsDirectory As String = "TelsaRenPrintScreen"
 
+    ''' <summary>
+    ''' The image formats that Save to folder offers, by the names that OptionsDialog stores.
+    ''' </summary>
+    Friend ReadOnly SaveImageFormats As String() = {"bmp", "png", "tiff", "gif", "jpg", "wmf", "emf", "ico"}
+
     Public ReadOnly MainIcon As Icon = LoadIcon()
     Public ReadOnly EditImageIcon As Icon = LoadIcon()
 
@@ -292,7 +297,7 @@ Public Module AppIcons
             .Replace("%sss%", time.ToString("fff")).Replace("%appDir%", Application.StartupPath)
         ' Only an image format's extension is replaced; any other name keeps all of its text and gets
         ' a closing dot, after which ChangeExtension adds the format's extension.
-        If Array.IndexOf({".bmp", ".png", ".tiff", ".gif", ".jpg", ".wmf", ".emf", ".ico"}, IO.Path.GetExtension(fileName).ToLowerInvariant()) < 0 Then fileName &= "."
+        If Array.IndexOf(SaveImageFormats, IO.Path.GetExtension(fileName).TrimStart("."c).ToLowerInvariant()) < 0 Then fileName &= "."
         fileName = IO.Path.ChangeExtension(fileName, My.Settings.ImageOutputSaveImageFormat)
         Dim filePath As String = IO.Path.Combine(My.Settings.ImageOutputSaveDirectory, fileName)
         If filePath.Contains("%NUM%") Then

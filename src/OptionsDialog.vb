@@ -19,7 +19,7 @@ Public Class OptionsDialog
         Next
 
         ' The formats in the order of the Select in Load and OK.
-        For Each format As String In New String() {"bmp", "png", "tiff", "gif", "jpg", "wmf", "emf", "ico"}
+        For Each format As String In AppIcons.SaveImageFormats
             ComboBoxDestinationImageFormat.Items.Add(format)
         Next
         ComboBoxDestinationImageFormat.SelectedIndex = 5
